@@ -1,0 +1,1171 @@
+Imports System.Math
+
+Partial Module Module1
+
+    Sub Main()
+
+        Dim massdisc As Double
+        Dim forceG As Double
+        Dim tteg, c As String
+        Dim cangle, phi0, phi1 As Object
+        Dim phi, phitarget As Double
+        Dim timemond, timemond2 As Object
+        Dim ho As Double
+        Dim nstr, ttt, tts, tts3 As String
+        Dim curvefactor, value1 As Object
+        Dim temp0, fact, fact2 As Double
+        Dim curve, curvein, error3, deltacalc, alpha0 As Object
+        Dim xsum0, ysum0 As Double
+        Dim extfactor, extin As Integer
+        Dim rmaxly As Long
+        Dim rsun As Double
+        Dim rsunly As Long
+        Dim distx, disty, neff, nefff, dubble As Double
+        Dim skipprompt As Integer
+        Dim xsum, ysum As Double
+        Dim targetcolumn, rring, r2, r1 As Object
+        Dim halfring, star, indx As Integer
+        Dim mhole As Double
+        Dim lindex, methin As Integer
+        Dim galmass As Double
+        Dim massbulge As Double
+        Dim test3a As Object
+        Dim totmass As Double
+        Dim a0in, ho2 As Object
+        Dim bmp As Bitmap
+        Dim ptr, ptr2, ringsext, ptr1, estep As Integer
+        Dim pi As Double
+        Dim exper As Object
+        Dim ringstep, rsum As Double
+        Dim istep, nringin As Integer
+        Dim rdist, b1, a1 As Double
+        Dim nstarin, ring1tel As Integer
+        Dim tt3x As String
+        Dim loopmode As Object
+        Dim startangle As Single
+        Dim vin, vtarget As Object
+        Dim vsign As Integer
+        Dim vvhole As Object
+        Dim vlin As Double
+        Dim vxs, vys As Object
+        Dim xstar0 As Double
+        Dim pictureWidth As Integer
+        Dim frac, ystar0 As Double
+        Dim ring, ring2, w1, irc As Object
+
+        indd1 = 0
+        RESIZEX(1)
+
+        Dim pictureHeight As Integer = Form2.PictureBox1.Height
+        pictureWidth = Form2.PictureBox1.Width
+        bmp = New Bitmap(pictureWidth, pictureHeight)
+        Form2.PictureBox1.Image = bmp
+
+Start1:
+
+        monda0 = 8.0E-13
+        ' Only this assignment takes effect. A positive Ta0 replaces it later.
+        monda0 = 1.2E-13
+        rsunly = 25000
+        rsun = rsunly * lightyear1
+        rmaxly = 60000
+        dmax = rmaxly * lightyear1
+        ' G is in km^3/(kg*s^2), so distances are in km, speeds in km/s and masses in kg.
+        G = 6.67E-20
+        galmass = 2.2E+41
+        msun = 2.0E+30
+        ' A year of 365.25 days is 31557600 seconds.
+        Dim year1 As Double = 31557600.0
+        initc = 0
+        startangle = 55
+        pi = Atan(1) * 4
+
+        height1 = Form2.PictureBox1.Height
+        centerx = height1 / 2
+        centery = centerx
+        mulx = height1 * 0.5 * 0.9
+
+        Form1.Ttotstar.Visible = True
+        Form1.Ltotstar.Visible = True
+        Form2.LAngle.Visible = True
+        Form2.TAngle.Visible = True
+
+        nstar = 50
+        nring = 50
+        estep = 1000
+        mhole = 0
+        methode = 1
+        istep = 0
+        ring1tel = 0
+        skipprompt = 0
+        ClsMesg()
+        loopmode = 0
+        curvefactor = 0
+
+        nringin = CInt(Val(Form1.Tnring.Text))
+        ' Non-numeric text gives 0 through Val, which is clamped up to one ring.
+        If nringin < 1 Then
+            nringin = 1
+        End If
+        If nringin > 50 Then
+            nringin = 50
+        End If
+        nring = nringin
+
+        If skipprompt = 0 Then
+            tt3x = "# of Rings (Max = 50, Standard = 10) "
+            TestTab(tt3x, tt3x, 52)
+        End If
+
+        Form1.Tnring.Text = Str(nring)
+
+        If skipprompt = 0 Then
+            tt3x = "# of Stars per Ring (Standard = 50) "
+            TestTab(tt3x, tt3x, 52)
+        End If
+
+        nstarin = CInt(Val(Form1.Tnstar.Text))
+        ' Values below 2 leave the default of 50 stars per ring.
+        If nstarin >= 2 Then
+            nstar = nstarin
+        End If
+
+        totstar = nstar * nring
+        Form1.Tnstar.Text = Str(nstar)
+        Form1.Ttotstar.Text = Str(totstar)
+
+        If totstar <= 1000 Then
+            Form1.Ttotstar.ForeColor = QBcolor(0)
+        Else
+            Form1.Ttotstar.ForeColor = QBcolor(2)
+            skipprompt = 1
+        End If
+
+        ' Mass calculation accepts up to 4000 stars, but the simulation accepts only 1000. This
+        ' loop waits for a button: Start restarts from Start1, End terminates, and any other key
+        ' falls through.
+        If totstar > 4000 Then
+
+            nstr = Str(totstar)
+            c = "Too many Stars for mass calc (max 4000)" + nstr
+            Form1.LMesg1.Text = c
+            Inkey = ""
+
+            Do
+                If initc = 1 Then
+                    If Form1.Command_Start.Text <> "Start" Then Form1.Command_Start.Text = "Start"
+                    Form1.Command_Start.Visible = True
+                End If
+                Application.DoEvents()
+            Loop While Inkey = ""
+
+            If Inkey = "Start" Then GoTo Start1
+
+            If Inkey = "End" Then
+                End
+            End If
+
+        End If
+
+        tt3x = "# of steps per revolution (Min = 100)"
+
+        lindex = CInt(Val(Form1.TBH.Text))
+
+        If lindex <= 0 Then
+            mhole = 0
+            istart = 1
+        Else
+            ' TBH is read in millions of solar masses, so 4 gives 8e36 kg. Zero or less means no
+            ' hole, and the table then starts at ring 1.
+            mhole = lindex * msun * 1000000.0
+            istart = 0
+        End If
+
+        extfactor = 1
+        Inkey = "Y"
+
+        If UCase(Inkey) = "Y" Then
+            tt3x = "Scale factor Extended Disc (1 = No, 10 = Standard) "
+            TestTab(tt3x, tt3x, 52)
+            extin = CInt(Val(Form1.TEdisk.Text))
+            If extin >= 1 Then
+                extfactor = extin
+            End If
+            dmax = dmax * extfactor
+            rmaxly = rmaxly * extfactor
+        End If
+
+        vtarget = 200
+
+        If nring > 0 Then
+            tt3x = "v in km/sec (Min = 100, Max = 400) "
+            TestTab(tt3x, tt3x, 52)
+            vin = Val(Form1.Tv.Text)
+            ' Only the magnitude is clamped to 100..400, and the sign is kept for display only. An
+            ' input of 0 shows as -100.
+            If vin > 0 Then
+                vsign = 1
+            Else
+                vsign = -1
+            End If
+            vtarget = Abs(vin)
+            If vtarget < 100 Then
+                vtarget = 100
+            End If
+            If vtarget > 400 Then
+                vtarget = 400
+            End If
+            Form1.Tv.Text = Str(vtarget * vsign)
+        End If
+
+        tt3x = "Integration methode 1 or 2"
+        methin = CInt(Val(Form1.Tmethode.Text))
+        If methin = 1 Or methin = 2 Then
+            methode = methin
+        End If
+        TestTab(tt3x, tt3x, 52)
+
+        curve = 2
+
+        ' A single ring always uses the flat curve, and the curve text is not consulted.
+        If nring > 1 Then
+            tt3x = "Galaxy rotation curve 1 to 6"
+            curvein = Form1.Tcurve.Text
+            If curvein >= 1 And curvein <= 6 Then
+                curve = curvein
+            End If
+            Form1.Tcurve.Text = Str(curve)
+            TestTab(tt3x, tt3x, 52)
+            curvefactor = Val(Form1.TC4.Text)
+        Else
+            curve = 1
+        End If
+
+        c = Form1.TMOND.Text
+        tt3x = "Mond (Y or N) "
+        TestTab(tt3x, tt3x, 52)
+        tt3x = tt3x + c
+
+        ' Only the exact text "Off" disables MOND.
+        If Form1.TMOND.Text = "Off" Then
+            mond = 0
+            mondini = 0
+        Else
+            mond = 1
+        End If
+
+        If mond = 1 Then
+            c = Form1.TMinit.Text
+            tt3x = "Mond Initialisation (Y or N) "
+            TestTab(tt3x, tt3x, 52)
+            If c = "No" Then
+                mondini = 0
+            Else
+                mondini = 1
+            End If
+            a0in = Val(Form1.Ta0.Text)
+            If a0in > 0 Then
+                monda0 = a0in * 1.0E-13
+            End If
+            tt3x = "Universal Constant a0 * 10^8 in cm/sec"
+            TestTab(tt3x, tt3x, 52)
+            value1 = monda0 * 1.0E+13
+            USINGX(value1, "##.#", tt3x)
+            loopmode = Val(Form1.TLoop.Text)
+        End If
+
+        ringstep = Int(250 / nring)
+
+        dist(0) = 0
+        x0(0) = 0
+        y0(0) = 0
+        m(0) = mhole
+
+        For ring = 1 To nring
+            m(ring) = 1
+            If ring = 1 Then
+                dist(ring) = ring
+            Else
+                dist(ring) = ring
+            End If
+        Next ring
+
+        ' This scales the ring indices so the outermost ring lands on dmax. With 10 rings and a
+        ' 60000 ly disc, ring k lies at 6000*k ly before rounding.
+        alpha0 = dmax / dist(nring)
+
+        isun = 1
+
+        For ring = 1 To nring
+
+            dist(ring) = dist(ring) * alpha0
+            ' The radius is rounded down to a whole multiple of LGroen light-years.
+            dist(ring) = LGroen * Int(dist(ring) / lightyear1 / LGroen) * lightyear1
+
+            ' isun ends as the outermost ring at or inside rsun, or stays 1 if none is.
+            If dist(ring) <= rsun Then
+                isun = ring
+            End If
+
+            rring = dist(ring)
+
+            trev = 2 * pi * dist(1) / vtarget
+            dt = trev / estep * 20
+            ' istep is reset to 0 on every pass through Start1, so every ring starts at angle 0
+            ' here.
+            angle0(ring) = istep * dt * vtarget / dist(ring)
+
+            For star = 1 To nstar
+
+                ' Stars are stored ring after ring starting at index 1. Index 0 is reserved for
+                ' the central black hole.
+                ptr = (ring - 1) * nstar + star
+
+                cangle = (star - 1) * pi * 2 / nstar
+                cangle = cangle + angle0(ring)
+                xstar0 = rring * Cos(cangle)
+                ystar0 = rring * Sin(cangle)
+
+                ' Tiny trigonometric residues near the axes are snapped to zero.
+                If Abs(xstar0) < 1.0E-10 Then
+                    xstar0 = 0
+                End If
+                If Abs(ystar0) < 1.0E-10 Then
+                    ystar0 = 0
+                End If
+
+                x0(ptr) = xstar0
+                y0(ptr) = ystar0
+
+            Next star
+
+        Next ring
+
+        vvr(0) = 0
+        vv(0) = 0
+
+        Select Case curve
+            Case 1
+                For ring = 1 To nring
+                    vvr(ring) = vtarget
+                Next ring
+            Case 2
+                For ring = 1 To nring
+                    ' With extfactor 1, curve 2 reaches 1 - e^-5, about 99.3 percent of vtarget,
+                    ' at the outer ring. Curves 3 and 5 pass vtarget when extfactor exceeds 1.
+                    frac = ring * extfactor / nring
+                    vvr(ring) = vtarget - vtarget * Exp(-frac * 5)
+                Next ring
+            Case 3
+                For ring = 1 To nring
+                    frac = ring * extfactor / nring
+                    vvr(ring) = vtarget * frac
+                Next ring
+            Case 4
+                For ring = 1 To nring
+                    ringsext = nring * extfactor
+                    frac = ring * extfactor / nring
+                    vvr(ring) = 1 * vtarget - vtarget * Exp(-frac * 7)
+                    halfring = nring / (2 * extfactor)
+                    ' Beyond halfring the curve decays exponentially at a rate set by curvefactor.
+                    ' Negative speeds are clipped to 0.
+                    If ring > halfring Then
+                        vvr(ring) = vtarget * Exp(-ring * curvefactor * extfactor / nring)
+                    End If
+                    If vvr(ring) < 0 Then
+                        vvr(ring) = 0
+                    End If
+                Next ring
+            Case 5
+                For ring = 1 To nring
+                    vlin = vtarget * ring * extfactor / nring
+                    vvr(ring) = vlin * vlin / vtarget
+                Next ring
+            ' Curve 6 sets ring masses directly and zero target speeds, and the mass solve below
+            ' is skipped for it.
+            Case 6
+                massbulge = 500000000.0 * msun
+                For ring = 1 To nring
+                    ringsext = nring * extfactor
+                    frac = ring * extfactor / nring
+                    mm(ring) = 1 * massbulge - massbulge * Exp(-frac * 10)
+                    halfring = nring / (4 * extfactor)
+                    If ring > halfring Then
+                        mm(ring) = massbulge * Exp(-ring * curvefactor * extfactor / nring)
+                    End If
+                    If mm(ring) < 0 Then
+                        mm(ring) = 0
+                    End If
+                    vvr(ring) = 0
+                Next ring
+        End Select
+
+        b1 = 0
+        a1 = 0
+
+        For ring = 1 To nring
+
+            For ring2 = 1 To nring
+
+                xsum = 0
+                ysum = 0
+
+                For star = 1 To nstar
+
+                    ptr2 = (ring2 - 1) * nstar + star
+                    ptr1 = (ring - 1) * nstar + 1
+
+                    r1 = dist(ring)
+                    r2 = dist(ring2)
+
+                    phi1 = angle0(ring)
+                    phi0 = angle0(ring2)
+
+                    phitarget = 0
+                    phi = (star - 1) * pi * 2 / nstar
+
+                    ' The probe star of each ring sits on the x axis at angle 0, so its radial
+                    ' pull is the x sum alone. Ring symmetry should leave b1 near zero.
+                    x0(ptr1) = r1 * Cos(phitarget)
+                    y0(ptr1) = r1 * Sin(phitarget)
+
+                    x0(ptr2) = r2 * Cos(phi + phi0 - phi1)
+                    y0(ptr2) = r2 * Sin(phi + phi0 - phi1)
+
+                    ' This skips only the probe acting on itself, which happens when ring2 = ring
+                    ' and star = 1.
+                    If ptr1 <> ptr2 Then
+
+                        distx = x0(ptr2) - x0(ptr1)
+                        disty = y0(ptr2) - y0(ptr1)
+
+                        rsum = distx * distx + disty * disty
+                        rdist = Sqrt(rsum)
+
+                        ' The sign is flipped so a net inward pull on the probe star comes out
+                        ' positive, matching v^2/r on the right-hand side. Because m(ring2) is
+                        ' still 1 here, faa is the pull per kilogram of per-star mass summed over
+                        ' a whole ring.
+                        forceG = -m(ring2) * G / rsum
+
+                        If ptr2 = 0 Then
+                            forceG = forceG * mhole
+                        End If
+
+                        xsum0 = forceG * distx / rdist
+                        ysum0 = forceG * disty / rdist
+
+                        xsum = xsum + xsum0
+                        ysum = ysum + ysum0
+
+                    End If
+
+                Next star
+
+                a1 = a1 + xsum
+                b1 = b1 + ysum
+
+                faa(ring, ring2) = xsum
+
+            Next ring2
+
+        Next ring
+
+        tteg = "sum of ax " + Str(a1) + "  sum of ay " + Str(b1)
+
+        Form3Mesg(0, tteg)
+
+        targetcolumn = 1
+
+        If curve < 6 Then
+
+            Select Case nring
+
+                Case 1
+
+                    mm(1) = vvr(1) * vvr(1) / dist(1)
+
+                    If mondini = 1 Then
+                        ' Under MOND initialisation the squared required acceleration is divided
+                        ' by a0, so the target becomes the Newtonian acceleration that deep MOND
+                        ' would raise to v^2/r.
+                        mm(1) = mm(1) * mm(1) / monda0
+                    End If
+
+                    If mond = 0 Then
+                        mm(1) = mm(1) - mhole * G / (dist(1) * dist(1))
+                    Else
+                        ' In deep MOND the hole's pull is sqrt(G*M*a0)/r rather than G*M/r^2.
+                        mm(1) = mm(1) - Sqrt(mhole * G * monda0 / (dist(1) * dist(1)))
+                    End If
+
+                    mm(1) = mm(1) / faa(1, 1)
+                    mm(0) = mhole
+
+                Case Is >= 2
+
+                    For ring = 1 To nring
+
+                        mm(ring) = vvr(ring) * vvr(ring) / dist(ring)
+
+                        If mondini = 1 Then
+                            mm(ring) = mm(ring) * mm(ring) / monda0
+                        End If
+
+                        ' The right-hand side is the required centripetal acceleration minus the
+                        ' hole's Newtonian pull.
+                        mm(ring) = mm(ring) - mhole * G / (dist(ring) * dist(ring))
+
+                    Next ring
+
+                    For ring = 1 To nring
+                        z(ring) = mm(ring)
+                    Next ring
+
+                    maxcoef = nring
+
+                    ' After the call, z is read back as the per-star mass of each ring.
+                    SOLVEEQUATIONS()
+
+                    For ring = 1 To nring
+                        mm(ring) = 0
+                    Next ring
+
+                    For ring = 1 To nring
+
+                        mm(ring) = mm(ring) + z(ring)
+
+                        ' A negative ring mass is carried outward into the next ring. A negative
+                        ' outermost ring is carried inward until some ring is positive. The flat
+                        ' curve 1 keeps negative masses.
+                        If mm(ring) < 0 And curve > 1 Then
+
+                            If ring < nring Then
+                                mm(ring + 1) = mm(ring + 1) + mm(ring)
+                                mm(ring) = 0
+                            Else
+                                star = nring
+                                Do
+                                    star = star - 1
+                                    mm(star) = mm(star) + mm(star + 1)
+                                    mm(star + 1) = 0
+                                Loop Until mm(star) > 0 Or star = 0
+                            End If
+
+                        End If
+
+                    Next ring
+
+                    ' This restores the hole mass, since the inward carry may reach index 0.
+                    mm(0) = mhole
+
+            End Select
+
+        End If
+
+        totmass = mm(0)
+
+        For ring = 1 To nring
+
+            totmass = totmass + nstar * mm(ring)
+
+            ' massdisc keeps the cumulative mass of all rings out to 60000 ly, with 1 ly of margin
+            ' for rounding. Rings of an extended disc beyond that count only in totmass.
+            If dist(ring) / lightyear1 <= 60001 Then
+                massdisc = totmass
+            End If
+
+        Next ring
+
+        If mond = 0 Then
+
+            For ring = 1 To nring
+
+                vv2(ring) = 0
+
+                For star = 1 To nring
+                    vv2(ring) = vv2(ring) + faa(ring, star) * mm(star)
+                Next star
+
+                If mond = 1 Then
+                    vv2(ring) = Sqrt(vv2(ring) * monda0)
+                End If
+
+                vv2(ring) = vv2(ring) + mhole * G / (dist(ring) * dist(ring))
+
+                ' A non-positive net acceleration gives a speed of zero rather than a root of a
+                ' negative number.
+                If vv2(ring) > 0 Then
+                    vv(ring) = Sqrt(vv2(ring) * dist(ring))
+                Else
+                    vv(ring) = 0
+                End If
+
+            Next ring
+
+        End If
+
+        If mond = 1 Then
+
+            Form1.LMesg1.Text = "Calculate Mass distribution"
+            Form1.Command_Continue.Text = "Stop"
+            Form1.Command_Continue.Visible = True
+
+            indx = 0
+            exper = 0
+            temp0 = 1
+
+            If ring1tel = 1 Then
+                ho2 = 1.6E+09F / (G * msun * monda0)
+                ho = Sqrt(G * ho2 * msun * monda0 / (dist(1) * dist(1)))
+                vvhole = Sqrt(ho * dist(1))
+            End If
+
+            ' The error history starts at 1e8 so the first passes cannot trip the rising-error or
+            ' unchanged-error exits.
+            neff = 100000000.0
+            nefff = neff
+
+Start45:
+
+            dubble = nefff
+            nefff = neff
+            neff = 0
+
+            For w1 = 1 To nring
+
+                xsum = 0
+                ysum = 0
+
+                For irc = 1 To nring
+
+                    For star = 1 To nstar
+
+                        ptr2 = (irc - 1) * nstar + star
+                        ptr1 = (w1 - 1) * nstar + 1
+
+                        If ptr1 <> ptr2 Then
+
+                            distx = x0(ptr2) - x0(ptr1)
+                            disty = y0(ptr2) - y0(ptr1)
+
+                            rsum = distx * distx + disty * disty
+                            rdist = Sqrt(rsum)
+
+                            If mm(irc) > 0 Then
+                                forceG = Sqrt(G * mm(irc) * monda0 / rsum)
+                            Else
+                                forceG = -Sqrt(-G * mm(irc) * monda0 / rsum)
+                            End If
+
+                            xsum0 = forceG * distx / rdist
+                            ysum0 = forceG * disty / rdist
+
+                            xsum = xsum + xsum0
+                            ysum = ysum + ysum0
+
+                        End If
+
+                    Next star
+
+                Next irc
+
+                temp = vvr(w1) * vvr(w1) / dist(w1)
+
+                forceG = -Sqrt(mhole * G * monda0 / (dist(w1) * dist(w1)))
+
+                xsum = xsum + forceG
+
+                ' xsum is negative for a net inward pull, so fact is the ratio of achieved to
+                ' required centripetal acceleration. The clamp below keeps it in 0.5..3, which
+                ' also overrides the -1 floor.
+                fact = -xsum / temp
+
+                If fact > 3 Then
+                    fact = 3
+                End If
+
+                If fact < -1 Then
+                    fact = -1
+                End If
+
+                If fact < 0.5 Then
+                    fact = 0.5
+                End If
+
+                If exper = 1 Then
+                    tteg = "fx" + Str(xsum) + " fy" + Str(ysum)
+                    tteg = tteg + " cor1"
+                    USINGX(fact, "###.####", tteg)
+                End If
+
+                ' Speed follows from v = sqrt(|a| * r).
+                v(w1) = Sqrt(Abs(xsum) * dist(w1))
+
+                neff = neff + (vvr(w1) - v(w1)) * (vvr(w1) - v(w1))
+
+                ' With MOND initialisation off, the first pass replaces the target curve with the
+                ' computed one. Later passes measure change against that curve, while this pass's
+                ' neff still uses the original target.
+                If indx = 0 And mondini = 0 Then
+                    vvr(w1) = v(w1)
+                End If
+
+                fact2 = v(w1) / vvr(w1)
+
+                If fact2 > 1.5 Then
+                    fact2 = 1.5
+                End If
+
+                If fact2 < 0.5 Then
+                    fact2 = 0.5
+                End If
+
+                m(w1) = mm(w1)
+
+                ' temp0 stays 1 in this routine, so corr always takes fact and fact2 only feeds
+                ' the exper output.
+                If temp0 = 1 Then
+                    corr(w1) = fact
+                Else
+                    corr(w1) = fact2
+                End If
+
+                If exper = 1 Then
+                    tteg = " cor2"
+                    USINGX(fact2, "###.####", tteg)
+                End If
+
+                If exper = 1 Then
+                    tteg = "vvr"
+                    value1 = vvr(w1)
+                    USINGX(value1, "#####.##", tteg)
+                    tteg = tteg + " vx"
+                    value1 = v(w1)
+                    USINGX(value1, "#####.##", tteg)
+                    tteg = tteg + " m" + Str(mm(w1) / msun) + "mm" + Str(mm(w1) / msun)
+                End If
+
+            Next w1
+
+            If loopmode = -1 Then
+                indx = loopmode
+                GoTo 567
+            End If
+
+            indx = indx + 1
+
+            ' The progress display refreshes only every LGroen passes.
+            If indx Mod LGroen = 0 Then
+                Form1.TLoop.Text = CStr(indx)
+                Form1.Terror.Text = CStr(Int(Sqrt(neff) * 1000) / 1000)
+                Application.DoEvents()
+            End If
+
+            ' The iteration stops when the summed squared speed error is unchanged to three
+            ' decimals, after 1000 passes, when the error rises twice in a row, on Stop, or when
+            ' loopmode is -1.
+            If Int(neff * 1000) = Int(nefff * 1000) Then
+                GoTo 567
+            End If
+
+            If indx = 1000 Then
+                GoTo 567
+            End If
+
+            If neff > nefff And nefff > dubble Then
+
+                tt3x = ""
+
+                For w1 = 1 To nring
+                    tt3x = tt3x + Str(Int(mm(w1) / msun))
+                Next w1
+
+                GoTo 567
+
+            End If
+
+            If Inkey = "Stop" Then
+                GoTo 567
+            End If
+
+            For w1 = 1 To nring
+
+                If mm(w1) > 0 Then
+
+                    If corr(w1) > 0 Then
+                        ' A positive ring mass is divided by the acceleration ratio. With fact = 2
+                        ' the mass is halved, but the deep-MOND pull only drops by a factor of
+                        ' about 1.41, so each pass is a damped step toward the target.
+                        mm(w1) = mm(w1) / corr(w1)
+                    Else
+                        mm(w1) = mm(w1) / corr(w1)
+                    End If
+
+                Else
+
+                    ' A negative mass is flipped positive and shrunk by LGroen. Anything under one
+                    ' solar mass is dropped to zero.
+                    mm(w1) = -mm(w1) / LGroen
+
+                    If Abs(mm(w1)) < msun Then
+                        mm(w1) = 0
+                    End If
+
+                End If
+
+            Next w1
+
+            GoTo Start45
+
+567:
+
+            Form1.TLoop.Text = Str(indx)
+            Form1.Terror.Text = CStr(Int(Sqrt(neff) * 1000) / 1000)
+            Form1.Command_Continue.Visible = False
+
+            Application.DoEvents()
+
+            For w1 = 1 To nring
+                vv(w1) = v(w1)
+            Next w1
+
+        End If
+
+        totmass = mm(0)
+
+        For ring = 1 To nring
+
+            totmass = totmass + nstar * mm(ring)
+
+            If dist(ring) / lightyear1 <= 60001 Then
+                massdisc = totmass
+            End If
+
+        Next ring
+
+        tteg = "grc  v target  v calc     m in m0   dens in ly  r in ly"
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        For ring = istart To nring
+
+            If ring > 0 Then
+
+                timemond = pi * dist(ring - 1) * dist(ring - 1) / 8.94916E+25
+
+                timemond2 = pi * dist(ring) * dist(ring) / 8.94916E+25
+
+                deltacalc = timemond2 - timemond
+
+            Else
+
+                ' The hole row uses a quarter of the first ring's disc area as its area.
+                deltacalc = pi * dist(ring + 1) * dist(ring + 1) / 8.94916E+25 / 4
+
+            End If
+
+            tteg = ""
+
+            USINGX(ring, "###", tteg)
+
+            value1 = vvr(ring)
+            USINGX(value1, "#######.#", tteg)
+
+            value1 = vv(ring)
+            USINGX(value1, "#######.#", tteg)
+
+            If ring > 0 Then
+
+                value1 = mm(ring) * nstar / msun
+                USINGX(value1, "##############", tteg)
+
+                value1 = mm(ring) * nstar / (deltacalc * msun)
+                USINGX(value1, "######.##", tteg)
+
+            Else
+
+                tteg = tteg
+                value1 = mm(ring) * 1 / msun
+                USINGX(value1, "##############", tteg)
+
+                value1 = mm(ring) * 1000 / (deltacalc * msun)
+                USINGX(value1, "######.##", tteg)
+
+            End If
+
+            value1 = dist(ring) / lightyear1
+            USINGX(value1, "##########", tteg)
+
+            Form3Mesg(targetcolumn, tteg)
+            targetcolumn = targetcolumn + 1
+
+            ' The row index is capped so later summary rows stay on the message area.
+            If targetcolumn > 29 Then
+                targetcolumn = 29
+            End If
+
+        Next ring
+
+        If targetcolumn > 25 Then
+            targetcolumn = 25
+        End If
+
+        tt3x = "# ring" + Str(nring)
+        TestTab(tt3x, tt3x, 20)
+
+        tt3x = tt3x + " # star" + Str(nstar)
+        TestTab(tt3x, tt3x, 40)
+
+        tt3x = tt3x + " total# star" + Str(totstar) + " maxcoef" + Str(maxcoef)
+
+        tteg = "r sun in ly" + Str(rsunly)
+
+        tts = "     index sun" + Str(isun)
+
+        tts3 = "        v sun" + Str(Int(vv(isun) * LGroen) / LGroen) + " km / sec "
+
+        tteg = tteg + tts
+        tteg = tteg + tts3
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        tteg = "m standard disc in m0"
+
+        value1 = massdisc / msun
+        USINGX(value1, "#############", tteg)
+
+        tteg = tteg + "       in 10^10 * m0"
+
+        value1 = massdisc / msun / powerten
+        USINGX(value1, "###.000", tteg)
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        tteg = "m extended disc in m0"
+
+        USINGX(totmass / msun, "#############", tteg)
+
+        tteg = tteg + "       in 10^10 * m0"
+
+        value1 = totmass / msun / powerten
+        USINGX(value1, "###.000", tteg)
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        test3a = mm(isun)
+
+        tteg = "m sun in m0          "
+
+        value1 = mm(isun) / msun
+        USINGX(value1, "#############", tteg)
+
+        tteg = tteg + "       in 10^10 * m0"
+
+        value1 = test3a / msun / powerten
+        USINGX(value1, "###.000", tteg)
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        If totstar <= 1000 Then
+
+            For ring = 1 To nring
+
+                For star = 1 To nstar
+
+                    ptr = (ring - 1) * nstar + star
+
+                    m(ptr) = mm(ring)
+
+                    ' The velocity is at a right angle to the radius, which gives circular orbits
+                    ' turning counter-clockwise. vsign is not applied here.
+                    cangle = (star - 1) * pi * 2 / nstar + pi / 2
+
+                    vxs = vv(ring) * Cos(cangle)
+                    vys = vv(ring) * Sin(cangle)
+
+                    If Abs(vxs) < 1.0E-15 Then
+                        vxs = 0
+                    End If
+                    If Abs(vys) < 1.0E-15 Then
+                        vys = 0
+                    End If
+
+                    vx0(ptr) = vxs
+                    vy0(ptr) = vys
+
+                Next star
+
+            Next ring
+
+            m(0) = mm(0)
+
+            vx0(0) = 0
+            vy0(0) = 0
+
+        End If
+
+        ' The step is a thousandth of the period of the sun ring. For r = 2.4e17 km at 200 km/s,
+        ' trev is about 7.5e15 s, roughly 2.4e8 years.
+        trev = 2 * pi * dist(isun) / vv(isun)
+
+        dt = trev / estep
+
+        tdelta = dt
+
+        h = dt
+
+        ttt = "T sun    in year1 " + Str(Int(trev / year1))
+
+        tts = " dt " + Str(Int(dt / year1))
+
+        error3 = Abs(angle0(2) - angle0(1))
+
+        If error3 <> 0 Then
+            tts3 = "  angle " + Str(Int(error3 * 180 * 1000 / pi) / 1000)
+        Else
+            tts3 = ""
+        End If
+
+        tteg = ttt + tts + tts3
+
+        Form3Mesg(targetcolumn, tteg)
+        targetcolumn = targetcolumn + 1
+
+        VBColor(7)
+        VBColor(15)
+
+        istep = istep + 1
+
+        ' Simulation is offered only for at most 1000 stars and a nonzero total mass.
+        If totstar > 1000 Then
+
+            nstr = Str(totstar)
+
+            c = "Too many Stars for simulation (max 1000)" + nstr
+
+            Form1.LMesg1.Text = c
+            Form1.Command_Start.Visible = False
+
+        ElseIf totmass = 0 Then
+
+            nstr = Str(totmass / msun)
+
+            c = "Total mass Galaxy too low = " + nstr
+
+            Form1.LMesg1.Text = c
+            Form1.Command_Start.Visible = False
+
+        Else
+
+            Form1.LMesg1.Text = "Perform Simulation ?"
+            Form1.Command_Start.Visible = True
+
+        End If
+
+        Form1.Command_End.Text = "End"
+        Form1.Command_Continue.Text = "No"
+        Form1.Command_Start.Text = "Yes"
+        Form1.Command_Continue.Visible = True
+
+        Form2.Visible = True
+
+        Form2.Tcycle.Text = "0"
+        Form2.TAngle.Text = "0"
+        Form2.Ttime.Text = "0"
+
+        Form2.PictureBox1.Image = bmp
+
+        initc = 0
+        Inkey = ""
+
+        ' Yes starts the simulation, No asks for changes, Start reruns from Start1, and End exits.
+        Do
+            Application.DoEvents()
+
+            If initc = 1 Then
+                Form1.Command_Start.Visible = True
+                If Form1.Command_Start.Text <> "Start" Then Form1.Command_Start.Text = "Start"
+                Form1.Command_Continue.Visible = False
+                Form1.LMesg1.Text = ""
+            End If
+
+            If Inkey = "End" Then
+                End
+            End If
+
+            If Inkey = "Start" Then GoTo Start1
+
+            If Inkey = "No" Then
+                Form1.LMesg1.Text = "Make Modification ?"
+                Form1.Command_Start.Text = "Start"
+                Inkey = ""
+            End If
+
+        Loop Until Inkey = "Yes"
+
+        Form1.LMesg1.Text = ""
+        Form1.Command_End.Text = "Stop"
+        Form1.Command_Continue.Visible = False
+        Form1.Command_Start.Visible = False
+
+        Form2.Visible = True
+
+        Form1.Lsun.Visible = True
+        Form1.Tsun.Visible = True
+        Form2.TAngle.Visible = True
+        Form2.LAngle.Visible = True
+
+        target = CInt(Val(Form1.TTarget.Text))
+
+        ClsMesg()
+
+        Form2.Visible = False
+        Application.DoEvents()
+        Form2.Visible = True
+
+        VBColor(7)
+
+        Module2.MainPP()
+
+        ' npreq selects the PP variant of each integration method.
+        Select Case methode
+            Case 1
+                If Module2.npreq = 0 Then
+                    METHODE1(bmp)
+                Else
+                    METHODE1_PP(bmp)
+                End If
+            Case 2
+                If Module2.npreq = 0 Then
+                    METHODE2(bmp)
+                Else
+                    METHODE2_PP(bmp)
+                End If
+        End Select
+
+        Form1.Command_Start.Visible = True
+        Form1.Command_Start.Text = "Start"
+        Form1.Command_End.Text = "End"
+        Form1.Lsun.Visible = False
+        Form1.Tsun.Visible = False
+        Form1.Ttotstar.Visible = False
+        Form1.Ltotstar.Visible = False
+
+        If initc = 0 Then
+            Form1.LMesg1.Text = "Make Modification ?"
+        End If
+
+        Do
+            Application.DoEvents()
+        Loop Until initc = 1
+
+        Form1.LMesg1.Text = ""
+
+    End Sub
+End Module
