@@ -50,16 +50,6 @@ Partial Public Class Form1
         initc = 0
 
         INKEY = ""
-        ' Load does not return while INKEY is empty; once any button sets it, End stops the
-        ' application.
-        Do
-            System.Windows.Forms.Application.DoEvents()
-            If initc = 1 Then
-                Command_Start.Visible = True
-                Command_End.Visible = True
-            End If
-        Loop Until INKEY <> ""
-        End
         '******************************
     End Sub
 

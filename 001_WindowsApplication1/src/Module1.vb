@@ -79,6 +79,8 @@ Module Module1
         Dim indexx, index1, index2, stap, telrun, ringin, istar, loopflag, dummy2 As Integer
         Dim cycledisc As Single
         Dim breedte As Integer
+        Form1.Show()
+        Form3.Show()
         Dim hoogte As Integer = Form2.PictureBox1.Height
         breedte = Form2.PictureBox1.Width
         Dim MyBitmap1 As Bitmap
@@ -177,6 +179,7 @@ TOET1:
                 wat4 = Str(totstar)
                 linetext = "Too many Stars for mass calc (max 4000)" + wat4
                 Form1.LMesg1.Text = linetext
+                Form1.Command_Start.Visible = True
                 '** wait for pressing Start
                 INKEY = ""
                 Do
@@ -886,6 +889,7 @@ TOET1:
                 If INKEY = "No" Then
                     Form1.LMesg1.Text = "Make Modification ?"
                     Form1.Command_Start.Text = "Start"
+                    Form1.Command_Start.Visible = True
                     INKEY = ""
                 End If
             Loop Until INKEY = "Yes"

@@ -28,7 +28,6 @@ Partial Module Module1
     Public Const Yellow = 14
     Public Const White = 15
 
-    Private Const ESC = 27
     Private Const ENTER = 13
     Private Const TAB0 = 9
     Public Const nmesg = 30
