@@ -21,7 +21,7 @@ Module Module1
     '************ Initial settings are read from Form1 ***************************************
     '***************************************************************************************
     Public trev, tdelta As Object
-    Public totstar, nstar, G As Object, maxcoef As Object
+    Public totstar, nstar, G As Object, maxcoef As Object = 0
     Public dt As Object, dmax As Object, height1 As Object
     Public mulx As Object, nring As Object, istart As Object, h As Object, sdt As Object
     Public isun As Object, msun As Object
@@ -74,7 +74,7 @@ Module Module1
         Dim hoekdiff, ringarea, inc, lijn, distr, xr, xr2, mstar2, monda0in As Object
         Dim arrow1, debugmode, loop1, dummy1, vorig, vsdisc, vtx, vty As Object
         Dim iring, iring2 As Object
-        Dim rmax, radius, mstar5 As Long
+        Dim rmax, radius As Long, mstar5 As Double
         Dim iter1, iter, laatmessage, stap1, huidig, i, tel, mstar3, runge, methode As Integer
         Dim indexx, index1, index2, stap, telrun, ringin, istar, loopflag, dummy2 As Integer
         Dim cycledisc As Single
@@ -1583,11 +1583,11 @@ TOET1:
         '****************************************************************
         If outx1 > powerten Then
             ' Above 10^10 the integer part is built from the quotient by 10^10 followed by the
-            ' remainder.
+            ' remainder in ten digits.
             inx1 = outx1 / powerten
             aaa = Str(Int(inx1))
             outx1 = outx1 - Int(inx1) * powerten
-            outy2 = LTrim(Str(Int(outx1)))
+            outy2 = Format(Int(outx1), "0000000000")
             aaa = aaa + outy2
             d3 = Len(aaa)
         Else

@@ -1,7 +1,7 @@
 Imports System.Math
 
 Partial Module Module1
-    Public maxcoef As Object
+    Public maxcoef As Object = 0
     Private Const ESC As Integer = &H1B
     ''''sub's and functions 
 
@@ -308,14 +308,14 @@ Partial Module Module1
 
         If inx > powerten Then
 
-            ' Above 10^10 the integer part is built from a high part and the remainder,
-            ' concatenated.
+            ' Above 10^10 the integer part is built from a high part and the remainder in ten
+            ' digits, concatenated.
             power_ten = inx / powerten
             out1 = Str(Int(power_ten))
 
             inx -= Int(power_ten) * powerten
 
-            temp = LTrim(Str(Int(inx)))
+            temp = Format(Int(inx), "0000000000")
             out1 += temp
 
 
