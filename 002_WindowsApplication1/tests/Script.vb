@@ -190,9 +190,9 @@ Friend Module Forms
                 window = search.StandardOutput.ReadLine()
                 search.WaitForExit()
             End Using
-            ' Clicks the middle of End (199, 9, 75 by 32) until the program has gone.
+            ' Clicks End (199, 9, 75 by 32, which the form's font scaling enlarges) until the program has gone.
             For attempt = 1 To 30
-                Diagnostics.Process.Start("xdotool", "mousemove --window " & window & " 236 25 click 1").WaitForExit()
+                Diagnostics.Process.Start("xdotool", "mousemove --window " & window & " 255 28 click 1").WaitForExit()
                 If started.WaitForExit(1000) Then Exit For
             Next
             Dim ended = started.HasExited
