@@ -107,24 +107,7 @@ Public Class JobTests
         Assert.True(shot.Shown("Form2") And shot.Shown("Form3"))
         Assert.False(shot.Shown("Form4"))
         Assert.Equal("grc  v target  v calc     m in m0   dens in ly  r in ly", shot.Row(1))
-        ' Curve 3: v = 200 ring / 3, rings at 20000, 40000 and 60000 ly; the masses give it back.
-        Dim totalMass = 0.0
-        For ring = 1 To 3
-            Dim columns = shot.Columns(ring + 1)
-            Assert.Equal(ring, columns(0))
-            Assert.Equal(Int(2000 * ring / 3) / 10, columns(1))
-            Assert.Equal(columns(1), columns(2))
-            Assert.True(columns(3) > 0)
-            Assert.Equal(20000 * ring, columns(5))
-            totalMass += columns(3)
-        Next
-        Assert.StartsWith("r sun in ly 25000     index sun 1", shot.Row(5))
-        ' The table truncates each mass, so sums may differ in the last digits.
-        Assert.InRange(shot.Columns(6)(0), totalMass - 10, totalMass + 10)
-        Assert.Equal(totalMass / 10000000000.0, shot.Columns(6)(1), 2)
-        Assert.InRange(shot.Columns(7)(0), totalMass - 10, totalMass + 10)
-        Assert.StartsWith("m sun in m0", shot.Row(8))
-        Assert.StartsWith("T sun    in year1", shot.Row(9))
+        AssertCurveThreeTable(shot, 200)
         Assert.Equal(" 12", shot("Form1.Ttotstar"))
         Assert.Equal(shot.Size("Form2.PictureBox1").Width, shot.Size("Form2.PictureBox1").Height)
     End Sub

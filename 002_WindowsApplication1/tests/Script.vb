@@ -134,6 +134,11 @@ Friend Class Snapshot
         Return texts("Form3.T" & i)
     End Function
 
+    ''' <summary>Column index of the table rows of rings 1 to 3, rows 2 to 4.</summary>
+    Function RingColumn(index As Integer) As Double()
+        Return Enumerable.Range(2, 3).Select(Function(row) Columns(row)(index)).ToArray()
+    End Function
+
     Function Rows() As String()
         Return Enumerable.Range(0, 30).Select(AddressOf Row).ToArray()
     End Function
@@ -169,6 +174,31 @@ Friend Module Forms
     ''' <summary>Raises the Click event of a text box, as a click of the mouse does.</summary>
     Sub ClickOn(box As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' The Newtonian table of three rings of four stars on curve 3, v = speed ring / 3, with rings at
+    ''' 20000, 40000 and 60000 ly: the masses give the target speeds back.
+    ''' </summary>
+    Sub AssertCurveThreeTable(shot As Snapshot, speed As Integer)
+        Dim totalMass = 0.0
+        For ring = 1 To 3
+            Dim columns = shot.Columns(ring + 1)
+            Assert.Equal(ring, columns(0))
+            Assert.Equal(Int(speed * 10 * ring / 3) / 10, columns(1))
+            Assert.Equal(columns(1), columns(2))
+            Assert.True(columns(3) > 0)
+            Assert.Equal(20000 * ring, columns(5))
+            totalMass += columns(3)
+        Next
+        Assert.StartsWith("r sun in ly 25000     index sun 1", shot.Row(5))
+        ' The table truncates each mass, so sums may differ in the last digits.
+        Assert.InRange(shot.Columns(6)(0), totalMass - 10, totalMass + 10)
+        Assert.Equal(totalMass / 10000000000.0, shot.Columns(6)(1), 2)
+        Assert.InRange(shot.Columns(7)(0), totalMass - 10, totalMass + 10)
+        Assert.StartsWith("m sun in m0", shot.Row(8))
+        Assert.Equal(shot.Columns(2)(3) / 4, shot.Columns(8)(0), 0)
+        Assert.StartsWith("T sun    in year1", shot.Row(9))
     End Sub
 
     ''' <summary>Runs body until condition holds and returns what the forms show then.</summary>

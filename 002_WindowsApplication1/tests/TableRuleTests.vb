@@ -1,8 +1,17 @@
 ''' <summary>
-''' The equation solver and the formatting of the ring table: each part has its own Module1 with
-''' them, and both test projects compile this file.
+''' The carrying of negative ring masses, the equation solver and the formatting of the ring table:
+''' each part has its own Module1 with them, and both test projects compile this file.
 ''' </summary>
 Public Class TableRuleTests
+    <Fact>
+    Sub NegativeRingMassesAreCarriedOutwardButKeptOnTheFlatCurve()
+        Assert.True(JobTests.Table("Tcurve=1").Columns(3)(3) < 0)
+        Dim carried = JobTests.Table("Tcurve=2")
+        Assert.Equal(0, carried.Columns(3)(3))
+        Assert.True(carried.Columns(4)(3) > 0)
+        Assert.NotEqual(carried.Columns(3)(1), carried.Columns(3)(2))
+    End Sub
+
     <Fact>
     Sub SolveEquationsSolvesTheRingSystem()
         Dim matrix = {{2.0, 1.0, 0.0}, {1.0, 3.0, 1.0}, {0.0, 1.0, 4.0}}
