@@ -1257,7 +1257,7 @@ End Sub
             n = 0
             Do
                 j = sync0(1) + sync0(2) + sync0(3) + sync0(4)
-                System.Windows.Forms.Application.DoEvents()
+                If pnbr = 1 Then System.Windows.Forms.Application.DoEvents()
             Loop While j <> np * stat
             If trace_pp1 = 1 Or n > 0 Then
                 msg = "Synchronisation" & Str(pnbr) & Str(sync0(1)) & Str(sync0(2)) & Str(sync0(3)) & Str(sync0(4)) & " np " & Str(np) & " match" & Str(n) & Str(nnout(pnbr))
@@ -1269,7 +1269,7 @@ End Sub
             n = 0
             Do
                 j = sync1(1) + sync1(2) + sync1(3) + sync1(4)
-                System.Windows.Forms.Application.DoEvents()
+                If pnbr = 1 Then System.Windows.Forms.Application.DoEvents()
             Loop While j <> np * stat
             If trace_pp1 = 1 Or n > 0 Then
                 msg = "Synchronisation" & Str(pnbr) & Str(sync1(1)) & Str(sync1(2)) & Str(sync1(3)) & Str(sync1(4)) & " np " & Str(np) & " match" & Str(n) & Str(nnout(pnbr))

@@ -180,10 +180,16 @@ Public Class JobTests
         Assert.Equal("0", shots(1)("Form4.Tnp"))
     End Sub
 
+    ''' <summary>
+    ''' A long Runge-Kutta run with two workers and the trace, which redraws the forms while the
+    ''' worker waits at its barriers, still reaches its Target.
+    ''' </summary>
     <Fact>
     Sub PpTraceWritesTheWorkerMessages()
-        Dim rows = Simulate(Sub() Return, "TTarget=1", "TNproc=2", "TPPtrace=1", "Tmethode=2")(1).Rows()
-        Assert.Contains(rows, Function(row) row.StartsWith("Assign"))
+        Assert.Contains(Simulate(Sub() Return, "TTarget=1", "TNproc=2", "TPPtrace=1")(1).Rows(), Function(row) row.StartsWith("Assign"))
+        Dim shots = Simulate(Sub() Return, "TTarget=400", "TNproc=2", "TPPtrace=1", "Tmethode=2")
+        Assert.Equal("400", shots(0)("Form2.Tcycle"))
+        Dim rows = shots(1).Rows()
         Assert.Contains(rows, Function(row) row.StartsWith("Synchronisation 1"))
         Assert.Contains(rows, Function(row) row.StartsWith("Cancel"))
     End Sub

@@ -50,6 +50,8 @@ Friend Class Script
                          For Each openForm In Application.OpenForms.Cast(Of Form)().ToList()
                              openForm.Dispose()
                          Next
+                         ' Sends the closing of their windows to the display, which otherwise keeps them shown.
+                         Application.DoEvents()
                          finished.Set()
                      End Try
                  End Sub)
