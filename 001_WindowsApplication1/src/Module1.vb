@@ -262,7 +262,7 @@ TOET1:
             EXX = 2 ' standaard bijdrage ring-massa
             If nring > 1 Then
                 wat = ("Galaxy rotation curve 1 to 6")
-                curve1 = Form1.Tcurve.Text
+                curve1 = Val(Form1.Tcurve.Text)
                 If curve1 >= 1 And curve1 <= 6 Then EXX = curve1
                 Form1.Tcurve.Text = Str(EXX)
                 Call TestTab(wat, wat, 52)
@@ -752,7 +752,7 @@ TOET1:
                 Else
                     skipwat = mm(iring) * 1 / msun
                     USINGX(skipwat, "##############", wat1)
-                    skipwat = mm(iring) * 1000 / (ringarea * msun)
+                    skipwat = mm(iring) * 1 / (ringarea * msun)
                     USINGX(skipwat, "######.##", wat1)
                 End If
                 skipwat = dist(iring) / lightyear1
@@ -953,7 +953,7 @@ TOET1:
             index = i - iring * nstar - 1
             ' colour per star index within the ring
             radi = Int(index / radix)
-            If index Mod radix = 0 Then Call DISPLAY(i, radi, mybitmap)
+            If index Mod radix = 0 Or i = 0 Then Call DISPLAY(i, radi, mybitmap)
         Next i
     End Sub
 
@@ -967,7 +967,7 @@ TOET1:
         colour1 = ((colourk Mod wit) + 1)
         If i = 0 Then colour1 = 0
         x = ((x0(i) - x0(0)) * mulx / dmax) + centerx
-        y = centery - ((y0(i) + y0(0)) * mulx / dmax)
+        y = centery - ((y0(i) - y0(0)) * mulx / dmax)
         Pset(x, y, QBcolor(colour1), mybitmap)
     End Sub
 
@@ -1591,7 +1591,9 @@ TOET1:
             aaa = aaa + outy2
             d3 = Len(aaa)
         Else
-            aaa = LTrim(Str(Int(outx1)))
+            ' Cut toward zero, so a negative value keeps its whole part and its sign.
+            aaa = LTrim(Str(Fix(outx1)))
+            If outx1 < 0 And outx1 > -1 Then aaa = "-0"
             d3 = Len(aaa)
         End If
         '****** align right *******************************************
@@ -1601,9 +1603,10 @@ TOET1:
         End If
         ' add the decimals
         If dp > 0 Then
-            outx1 = outx1 - Int(outx1)
+            ' The decimals come from the value's shortest decimal text, so 3.05 gives 05.
+            outx1 = Abs(CDec(CDbl(outx1).ToString("R")) - CDec(Fix(outx1)))
             vol = 10 ^ dp
-            outx1 = outx1 * vol
+            outx1 = outx1 * CDec(vol)
             outy2 = CStr(Int(outx1))
             d4 = Len(outy2)
             If d4 < dp Then
