@@ -194,11 +194,11 @@ Public Class Form1
     End Sub
 
     Private Sub TBH_TextClick(sender As Object, e As EventArgs) Handles TBH.Click
-        ' Empty text becomes "0" without setting initc. "0" becomes "1", and other values stay as
-        ' they are.
+        ' Empty text becomes "0" without setting initc. Text that Main reads as 0 becomes "1", and
+        ' other values stay as they are.
         If TBH.Text = "" Then
             TBH.Text = "0" : Exit Sub
-        ElseIf TBH.Text = 0 Then
+        ElseIf Val(TBH.Text) = 0 Then
             TBH.Text = 1
         End If
         initc = 1

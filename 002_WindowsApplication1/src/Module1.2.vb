@@ -230,7 +230,7 @@ Start1:
         ' A single ring always uses the flat curve, and the curve text is not consulted.
         If nring > 1 Then
             tt3x = "Galaxy rotation curve 1 to 6"
-            curvein = Form1.Tcurve.Text
+            curvein = Val(Form1.Tcurve.Text)
             If curvein >= 1 And curvein <= 6 Then
                 curve = curvein
             End If
@@ -890,7 +890,7 @@ Start45:
                 value1 = mm(ring) * 1 / msun
                 USINGX(value1, "##############", tteg)
 
-                value1 = mm(ring) * 1000 / (deltacalc * msun)
+                value1 = mm(ring) * 1 / (deltacalc * msun)
                 USINGX(value1, "######.##", tteg)
 
             End If

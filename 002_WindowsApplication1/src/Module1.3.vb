@@ -28,7 +28,7 @@ Partial Module Module1
             jpixel = Int((i - 1) / nstar)
             ipixel = i - jpixel * nstar - 1
             ikleur = Int(ipixel / ks)
-            If ipixel Mod ks = 0 Then Call DISPLAY(i, ikleur, mybitmap)
+            If ipixel Mod ks = 0 Or i = 0 Then Call DISPLAY(i, ikleur, mybitmap)
         Next i
     End Sub
 

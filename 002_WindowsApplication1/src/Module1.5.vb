@@ -325,7 +325,9 @@ Partial Module Module1
         Else
 
             'PROCESS INTEGER PART OF SMALL NUMBER UNWIND
-            out1 = LTrim(Str(Int(inx)))
+            ' Cut toward zero, so a negative value keeps its whole part and its sign.
+            out1 = LTrim(Str(Fix(inx)))
+            If inx < 0 And inx > -1 Then out1 = "-0"
             len1 = Len(out1)
             If print_comma = 1 Then
             End If
@@ -344,16 +346,17 @@ Partial Module Module1
         'PROCESS DECIMAL PART SMALL NUMBER UNWIND
 
         If dec_digits > 0 Then
-            inx -= Int(inx)
+            inx1 = Abs(CDec(inx.ToString("R")) - CDec(Fix(inx)))
 
 
             power_ten = 10 ^ dec_digits
 
-            inx *= power_ten
+            inx1 *= CDec(power_ten)
 
 
-            ' Fraction scaled and truncated: 3.05 with 2 decimals gives 5, padded below to "05".
-            liltpart = Int(inx)
+            ' Fraction of the value's shortest decimal text, scaled and truncated: 3.05 with 2
+            ' decimals gives 5, padded below to "05".
+            liltpart = Int(inx1)
 
             len2 = Len(liltpart)
 

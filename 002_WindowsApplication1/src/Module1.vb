@@ -21,7 +21,7 @@ Partial Module Module1
     Public Const Brown = 6
     Public Const Gray = 7
     Public Const LBlue = 9
-    Public Const LGreen = 2
+    Public Const LGreen = 10
     Public Const LCyan = 11
     Public Const LRed = 12
     Public Const Magenta = 13

@@ -26,6 +26,9 @@ Module Module2
         np = 1
         trace_pp = Val(Form1.TPPtrace.Text)
         npreq = Val(Form1.TNproc.Text)
+        ' A negative count runs alone, and more than npmax workers run as npmax.
+        If npreq < 0 Then npreq = 0
+        If npreq > npmax Then npreq = npmax
         ' Val returns 0 for empty or non-numeric text, so an unusable worker count also turns
         ' tracing off.
         If npreq = 0 Then trace_pp = 0

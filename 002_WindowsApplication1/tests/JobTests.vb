@@ -98,6 +98,9 @@ Public Class JobTests
                        Assert.Equal("0", form.TBH.Text)
                        ClickOn(form.TBH)
                        Assert.Equal("1", form.TBH.Text)
+                       form.TBH.Text = "x"
+                       ClickOn(form.TBH)
+                       Assert.Equal("1", form.TBH.Text)
                    End Sub)
     End Sub
 
@@ -154,6 +157,13 @@ Public Class JobTests
         Assert.Equal(" 18", withWorkers(0)("Form4.TBx1"))
         Assert.Equal(" 18", withWorkers(0)("Form4.TBx2"))
         Assert.Equal(" 0", withWorkers(0)("Form4.TBx3"))
+
+        ' More than four workers run as four, and a negative count runs alone.
+        Dim tooMany = Simulate(Sub() Return, "TTarget=3", "TNproc=5")
+        AssertSameStars(onOneThread, Stars())
+        Assert.Equal(" 9", tooMany(0)("Form4.TBx4"))
+        Simulate(Sub() Return, "TTarget=3", "TNproc=-1")
+        AssertSameStars(onOneThread, Stars())
     End Sub
 
     <Fact>

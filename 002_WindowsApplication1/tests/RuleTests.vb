@@ -38,6 +38,7 @@ Public Class RuleTests
         Assert.Equal(" 50", high("Form1.Tnring"))
         Assert.Equal("-400", high("Form1.Tv"))
         Assert.Equal(" 2", high("Form1.Tcurve"))
+        Assert.Equal(" 2", JobTests.Table("Tcurve=")("Form1.Tcurve"))
     End Sub
 
     <Fact>
