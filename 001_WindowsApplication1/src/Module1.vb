@@ -964,7 +964,7 @@ TOET1:
     Sub DISPLAY(i, colourk, mybitmap)
         Dim ix, colour1, x, y As Object
         ix = Int((i - 1) / nstar)
-        colour1 = ((colourk Mod wit) + 1)
+        colour1 = ((colourk Mod 15) + 1)
         If i = 0 Then colour1 = 0
         x = ((x0(i) - x0(0)) * mulx / dmax) + centerx
         y = centery - ((y0(i) - y0(0)) * mulx / dmax)
@@ -1429,8 +1429,7 @@ TOET1:
 
     ''' <summary>
     ''' Row i of Form3 is text box Ti; only 0 to 29 exist (nmesg = 30), and other values write
-    ''' nothing. The colour and key constants in some labels serve only as the numbers 12, 13, 14,
-    ''' 15 and 27.
+    ''' nothing.
     ''' </summary>
     Sub Form3Mesg(i, text)
         Select Case i
@@ -1458,13 +1457,13 @@ TOET1:
                 Form3.T10.Text = text
             Case 11
                 Form3.T11.Text = text
-            Case rood '12
+            Case 12
                 Form3.T12.Text = text
-            Case ENTER '13
+            Case 13
                 Form3.T13.Text = text
-            Case geel  '14
+            Case 14
                 Form3.T14.Text = text
-            Case wit '15
+            Case 15
                 Form3.T15.Text = text
             Case 16
                 Form3.T16.Text = text
@@ -1488,7 +1487,7 @@ TOET1:
                 Form3.T25.Text = text
             Case 26
                 Form3.T26.Text = text
-            Case ESC '27
+            Case 27
                 Form3.T27.Text = text
             Case 28
                 Form3.T28.Text = text

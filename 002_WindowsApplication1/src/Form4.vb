@@ -47,8 +47,8 @@ Public Class Form4
     End Sub
 
     ''' <summary>
-    ''' Serves slot 2 of the shared arrays. state2 reports 0 waiting, 2 running, 3 pass finished and
-    ''' 5 exited.
+    ''' Serves slot 2 of the shared arrays. state2 reports 0 waiting, ActiveSt running, FinishedSt
+    ''' pass finished and Endst exited.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
         Dim BW1 As System.ComponentModel.BackgroundWorker
@@ -64,8 +64,8 @@ Public Class Form4
             End If
         End If
         Do
-            If (state1(2) = 1) Then
-                state2(2) = 2
+            If (state1(2) = StartSt) Then
+                state2(2) = ActiveSt
                 ' The start flag is cleared before computing, so a start set during the run
                 ' triggers one more pass.
                 state1(2) = 0
@@ -82,16 +82,16 @@ Public Class Form4
                     Methode_2_PP2()
                 End If
 
-                state2(2) = 3
+                state2(2) = FinishedSt
             Else
                 ' Sleeps between polls so waiting does not spin a core.
                 System.Threading.Thread.Sleep(1)
             End If
 
-        Loop Until state1(2) = 4
-        ' Stop (4) is checked only after a pass, so a running computation finishes first.
+        Loop Until state1(2) = CancelSt
+        ' CancelSt is checked only after a pass, so a running computation finishes first.
         ' Resetting state1 leaves the slot ready for a restart.
-        state2(2) = 5
+        state2(2) = Endst
         state1(2) = 0
 
     End Sub
@@ -113,8 +113,8 @@ Public Class Form4
         End If
 
         Do
-            If (state1(3) = 1) Then
-                state2(3) = 2
+            If (state1(3) = StartSt) Then
+                state2(3) = ActiveSt
                 state1(3) = 0
                 If (Trace = 1) Then
 
@@ -130,13 +130,13 @@ Public Class Form4
 
                 End If
 
-                state2(3) = 3
+                state2(3) = FinishedSt
             Else
                 System.Threading.Thread.Sleep(1)
             End If
 
-        Loop Until state1(3) = 4
-        state2(3) = 5
+        Loop Until state1(3) = CancelSt
+        state2(3) = Endst
         state1(3) = 0
 
     End Sub
@@ -158,8 +158,8 @@ Public Class Form4
         End If
 
         Do
-            If (state1(4) = 1) Then
-                state2(4) = 2
+            If (state1(4) = StartSt) Then
+                state2(4) = ActiveSt
                 state1(4) = 0
                 If (Trace = 1) Then
 
@@ -177,13 +177,13 @@ Public Class Form4
                 End If
 
 
-                state2(4) = 3
+                state2(4) = FinishedSt
             Else
                 System.Threading.Thread.Sleep(1)
             End If
 
-        Loop Until state1(4) = 4
-        state2(4) = 5
+        Loop Until state1(4) = CancelSt
+        state2(4) = Endst
         state1(4) = 0
 
     End Sub

@@ -62,7 +62,7 @@ Partial Module Module1
         Dim rr1, rrs As String
         Dim m2 As Object
         m2 = 0
-        VBColor(7)
+        VBColor(Gray)
         Form1.Tsun.Text = Str(isun)
         rrs = Str(Int(sdt * 360 * 100 / trev) / 100)
         rr1 = "# ring " & Form1.Tnring.Text & "    # star" & Form1.Tnstar.Text
@@ -194,7 +194,7 @@ skipi4:
                 Form2.TAngle.Text = ss1
             End If
             ' Int(t2*10)/10 keeps one decimal. Example: 3.47 s shows 3.4.
-            Form2.Ttime.Text = Str(Int(t2 * LGroen) / LGroen)
+            Form2.Ttime.Text = Str(Int(t2 * 10) / 10)
             ' The old state is overwritten only after all stars have their new values, because any
             ' earlier copy would mix the two time levels.
             For j = istart To totstar
@@ -273,7 +273,7 @@ l1:
                 vx0(j) = vx1(j)
                 vy0(j) = vy1(j)
             Next j
-            Form2.Ttime.Text = Str(Int(t2 * LGroen) / LGroen)
+            Form2.Ttime.Text = Str(Int(t2 * 10) / 10)
             System.Windows.Forms.Application.DoEvents()
             If Inkey = "End" Then End ' stop
             If Inkey = "Stop" Or i9 = target Then

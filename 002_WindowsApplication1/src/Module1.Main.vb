@@ -135,9 +135,9 @@ Start1:
         Form1.Ttotstar.Text = Str(totstar)
 
         If totstar <= 1000 Then
-            Form1.Ttotstar.ForeColor = QBcolor(0)
+            Form1.Ttotstar.ForeColor = QBcolor(Black)
         Else
-            Form1.Ttotstar.ForeColor = QBcolor(2)
+            Form1.Ttotstar.ForeColor = QBcolor(Groen)
             skipprompt = 1
         End If
 
@@ -299,8 +299,8 @@ Start1:
         For ring = 1 To nring
 
             dist(ring) = dist(ring) * alpha0
-            ' The radius is rounded down to a whole multiple of LGroen light-years.
-            dist(ring) = LGroen * Int(dist(ring) / lightyear1 / LGroen) * lightyear1
+            ' The radius is rounded down to a whole multiple of 10 light-years.
+            dist(ring) = 10 * Int(dist(ring) / lightyear1 / 10) * lightyear1
 
             ' isun ends as the outermost ring at or inside rsun, or stays 1 if none is.
             If dist(ring) <= rsun Then
@@ -755,8 +755,8 @@ Start45:
 
             indx = indx + 1
 
-            ' The progress display refreshes only every LGroen passes.
-            If indx Mod LGroen = 0 Then
+            ' The progress display refreshes only every 10 passes.
+            If indx Mod 10 = 0 Then
                 Form1.TLoop.Text = CStr(indx)
                 Form1.Terror.Text = CStr(Int(Sqrt(neff) * 1000) / 1000)
                 Application.DoEvents()
@@ -804,9 +804,9 @@ Start45:
 
                 Else
 
-                    ' A negative mass is flipped positive and shrunk by LGroen. Anything under one
+                    ' A negative mass is flipped positive and shrunk by 10. Anything under one
                     ' solar mass is dropped to zero.
-                    mm(w1) = -mm(w1) / LGroen
+                    mm(w1) = -mm(w1) / 10
 
                     If Abs(mm(w1)) < msun Then
                         mm(w1) = 0
@@ -853,16 +853,16 @@ Start45:
 
             If ring > 0 Then
 
-                timemond = pi * dist(ring - 1) * dist(ring - 1) / 8.94916E+25
+                timemond = pi * dist(ring - 1) * dist(ring - 1) / (lightyear1 * lightyear1)
 
-                timemond2 = pi * dist(ring) * dist(ring) / 8.94916E+25
+                timemond2 = pi * dist(ring) * dist(ring) / (lightyear1 * lightyear1)
 
                 deltacalc = timemond2 - timemond
 
             Else
 
                 ' The hole row uses a quarter of the first ring's disc area as its area.
-                deltacalc = pi * dist(ring + 1) * dist(ring + 1) / 8.94916E+25 / 4
+                deltacalc = pi * dist(ring + 1) * dist(ring + 1) / (lightyear1 * lightyear1) / 4
 
             End If
 
@@ -924,7 +924,7 @@ Start45:
 
         tts = "     index sun" + Str(isun)
 
-        tts3 = "        v sun" + Str(Int(vv(isun) * LGroen) / LGroen) + " km / sec "
+        tts3 = "        v sun" + Str(Int(vv(isun) * 10) / 10) + " km / sec "
 
         tteg = tteg + tts
         tteg = tteg + tts3
@@ -1037,8 +1037,8 @@ Start45:
         Form3Mesg(targetcolumn, tteg)
         targetcolumn = targetcolumn + 1
 
-        VBColor(7)
-        VBColor(15)
+        VBColor(Gray)
+        VBColor(White)
 
         istep = istep + 1
 
@@ -1129,7 +1129,7 @@ Start45:
         Application.DoEvents()
         Form2.Visible = True
 
-        VBColor(7)
+        VBColor(Gray)
 
         Module2.MainPP()
 

@@ -271,9 +271,8 @@ Partial Module Module1
         ' ********** changed from 0003 2010
         ttel = ttel + 1 'cycles
         Form2.Tcycle.Text = ttel
-        ' The running time is truncated to steps of 1/LGroen. With LGroen=10, a time of 12.37
-        ' shows 12.3.
-        Form2.Ttime.Text = [Str]((Int(ttee * LGroen)) / LGroen) ' running time
+        ' The running time is truncated to tenths: a time of 12.37 shows 12.3.
+        Form2.Ttime.Text = [Str]((Int(ttee * 10)) / 10) ' running time
         '////////////////////////////////////////////////////////////////////////////
         System.Windows.Forms.Application.DoEvents()     ' allow the user to input "end" (STOP)
         ' End terminates the whole application at once.

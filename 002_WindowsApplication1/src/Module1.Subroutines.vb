@@ -44,8 +44,8 @@ Partial Module Module1
             End If
             counter = counter + 1
             Form2.Tcycle.Text = counter
-            ' LGroen is 10 here, so the time keeps one decimal: 3.47 shows as 3.4.
-            Form2.Ttime.Text = Str(Int(t31 * LGroen) / LGroen)
+            ' The time keeps one decimal: 3.47 shows as 3.4.
+            Form2.Ttime.Text = Str(Int(t31 * 10) / 10)
 
             ' Inkey and initc only change during DoEvents, so this call is what lets the buttons
             ' reach the loop.
@@ -160,9 +160,9 @@ Partial Module Module1
                 Form3.T8.Text = (text)
             Case 9
                 Form3.T9.Text = (text)
-            Case LGroen
+            Case 10
                 Form3.T10.Text = (text)
-            Case LCyan
+            Case 11
                 Form3.T11.Text = (text)
             Case 12
                 Form3.T12.Text = (text)
@@ -194,7 +194,7 @@ Partial Module Module1
                 Form3.T25.Text = (text)
             Case 26
                 Form3.T26.Text = (text)
-            Case ESC
+            Case 27
                 Form3.T27.Text = (text)
             Case 28
                 Form3.T28.Text = (text)
