@@ -66,17 +66,17 @@ Module Module1
         ' rotation curve, shows the ring table in Form3, then runs the chosen integrator until
         ' stopped.
         Dim force, hk0, hk1, vs, corrkeuze, factor, factor1 As Double
-        Dim ax, ay, amass, dx, dy, err1, err12, err11, sum1x, sum1y As Double
-        Dim mstar4, dum1, totring2, totring1, graden, formstart As Double
+        Dim ax, ay, rsun, dx, dy, err1, err12, err11, sum1x, sum1y As Double
+        Dim mstar4, dum1, totring2, totring1, pi, formstart As Double
         Dim afst2, dist1, totax, totay, xpos, ypos, vlin, fractie, tset As Double
         Dim linetext, wat, wat1, wat2, wat3, wat4, wat5 As String
-        Dim hoek, angle1, angle2, area1, area2, wc, skipwat, EXX, curve1 As Object
+        Dim hoek, angle1, angle2, area1, area2, curvefactor, skipwat, curve, curvein As Object
         Dim hoekdiff, ringarea, inc, lijn, distr, xr, xr2, mstar2, monda0in As Object
-        Dim arrow1, debugmode, loop1, dummy1, vorig, vsdisc, vtx, vty As Object
+        Dim arrow1, debugmode, loop1, vin, vtarget, vsdisc, vtx, vty As Object
         Dim iring, iring2 As Object
         Dim rmax, radius As Long, mstar5 As Double
-        Dim iter1, iter, laatmessage, stap1, huidig, i, tel, mstar3, runge, methode As Integer
-        Dim indexx, index1, index2, stap, telrun, ringin, istar, loopflag, dummy2 As Integer
+        Dim extfactor, extin, laatmessage, stap1, halfring, i, tel, bhin, runge, methode As Integer
+        Dim indexx, index1, index2, stap, telrun, ringin, istar, loopflag, vsign As Integer
         Dim cycledisc As Single
         Dim breedte As Integer
         Form1.Show()
@@ -101,8 +101,8 @@ TOET1:
             '******************************************************************
             ' radius = 25000light years
             radius = 25000
-            ' amass holds the Sun's orbit radius in km and is used only to find the Sun's ring.
-            amass = radius * lightyear1 'outer range distance kilometer
+            ' rsun is the Sun's orbit radius in km, used only to find the Sun's ring.
+            rsun = radius * lightyear1 'outer range distance kilometer
             rmax = 60000 ' max light years
             dmax = rmax * lightyear1 'max kilometer
             ' Units are km, kg and s: G in km³/(kg·s²), light years in km.
@@ -115,8 +115,7 @@ TOET1:
             tset = 365.25 * 24 * 3600 'seconds in 1 year orbit
             initc = 0
             cycledisc = 55 '** aantal cycli in 1 orbit of disc
-            ' graden holds π, not degrees; all angles here are in radians.
-            graden = (Atan(1) * 4)
+            pi = (Atan(1) * 4)
 
             height1 = Form2.PictureBox1.Height
             centerx = height1 / 2
@@ -146,7 +145,7 @@ TOET1:
 
             Call ClsMesg()
             loop1 = 0
-            wc = 0
+            curvefactor = 0
             ' Clamped to 1..50, the size of the ring arrays and faa.
             ringin = CInt(Val(Form1.Tnring.Text))
             If ringin < 1 Then ringin = 1
@@ -205,49 +204,49 @@ TOET1:
             '     the mass factor of the black hole in the center
             wat = ("Mass factor of Black Hole in center (0 = no BH) ")
             Call TestTab(wat, wat, 52)
-            mstar3 = CInt(Val(Form1.TBH.Text))
+            bhin = CInt(Val(Form1.TBH.Text))
             ' TBH counts millions of solar masses: 4 gives 8e36 kg. Without a central mass istart
             ' = 1, so star 0 is left out of drawing and integration.
-            If mstar3 <= 0 Then
+            If bhin <= 0 Then
                 mstar4 = 0
                 istart = 1
             Else
-                mstar4 = mstar3 * msun * 10 ^ 6 ' central star(s)
+                mstar4 = bhin * msun * 10 ^ 6 ' central star(s)
                 istart = 0
             End If
             ' scale factor for extended mass area
-            iter1 = 1
+            extfactor = 1
             INKEY = "Y"
             If UCase(INKEY) = "Y" Then
                 wat = "Scale factor Extended Disc (1 = No, 10 = Standard) "
                 Call TestTab(wat, wat, 52)
-                iter = CInt(Val(Form1.TEdisk.Text))
-                If iter >= 1 Then
-                    iter1 = iter
+                extin = CInt(Val(Form1.TEdisk.Text))
+                If extin >= 1 Then
+                    extfactor = extin
                 End If
                 ' The extended disc factor stretches the outer radius: 10 gives 600000 ly instead
                 ' of 60000.
-                dmax = dmax * iter1
-                rmax = rmax * iter1
+                dmax = dmax * extfactor
+                rmax = rmax * extfactor
             End If
 
             ' >> velocity in km/s
-            vorig = 200
+            vtarget = 200
             If nring > 0 Then
                 wat = "v in km/sec (Min = 100, Max = 400) "
                 Call TestTab(wat, wat, 52)
-                dummy1 = Val(Form1.Tv.Text)
-                If dummy1 > 0 Then
-                    dummy2 = 1
+                vin = Val(Form1.Tv.Text)
+                If vin > 0 Then
+                    vsign = 1
                 Else
-                    dummy2 = -1
+                    vsign = -1
                 End If
                 ' Speed is clamped to 100..400 km/s; the sign of the entry is only echoed back to
                 ' the text box.
-                vorig = Abs(dummy1)
-                If vorig < 100 Then vorig = 100
-                If vorig > 400 Then vorig = 400
-                Form1.Tv.Text = Str(vorig * dummy2)
+                vtarget = Abs(vin)
+                If vtarget < 100 Then vtarget = 100
+                If vtarget > 400 Then vtarget = 400
+                Form1.Tv.Text = Str(vtarget * vsign)
             End If
 
             ' >> integration method
@@ -259,16 +258,16 @@ TOET1:
             Call TestTab(wat, wat, 52)
 
             ' >> rotation curve
-            EXX = 2 ' standaard bijdrage ring-massa
+            curve = 2 ' standaard bijdrage ring-massa
             If nring > 1 Then
                 wat = ("Galaxy rotation curve 1 to 6")
-                curve1 = Val(Form1.Tcurve.Text)
-                If curve1 >= 1 And curve1 <= 6 Then EXX = curve1
-                Form1.Tcurve.Text = Str(EXX)
+                curvein = Val(Form1.Tcurve.Text)
+                If curvein >= 1 And curvein <= 6 Then curve = curvein
+                Form1.Tcurve.Text = Str(curve)
                 Call TestTab(wat, wat, 52)
-                wc = Val(Form1.TC4.Text)
+                curvefactor = Val(Form1.TC4.Text)
             Else
-                EXX = 1
+                curve = 1
             End If
 
             '************************************************************
@@ -328,15 +327,15 @@ TOET1:
                 ' Radii are rounded down to whole tens of light years: 6666.6 ly becomes 6660 ly.
                 dist(iring) = 10 * Int(dist(iring) / lightyear1 / 10) * lightyear1
                 ' Which index ring Sun in
-                If dist(iring) <= amass Then isun = iring
+                If dist(iring) <= rsun Then isun = iring
                 distr = dist(iring)
                 ' cyclusperiod based on the first ring and v
-                trev = (2 * graden * dist(1)) / vorig
+                trev = (2 * pi * dist(1)) / vtarget
                 ' This trev and dt only feed angle0; both are set again from the Sun's orbit
                 ' before the run.
                 dt = (trev / stap) * 20 'timestap in seconds
                 ' telrun is 0 here on every pass of the setup, so every ring starts at angle 0.
-                angle0(iring) = telrun * dt * vorig / dist(iring)
+                angle0(iring) = telrun * dt * vtarget / dist(iring)
 
                 ' 1000 = maximum total of stars
                 For i = 1 To nstar
@@ -344,7 +343,7 @@ TOET1:
                     ' central mass. With nstar 10, ring 3 is 21 to 30.
                     indexx = (iring - 1) * nstar + i
 
-                    hoek = ((i - 1) * graden * 2) / nstar
+                    hoek = ((i - 1) * pi * 2) / nstar
                     hoek = hoek + angle0(iring)
                     ' distribution startpoint stars over ring
                     xpos = distr * Cos(hoek)
@@ -363,56 +362,54 @@ TOET1:
             '****************************************************************
             vvr(0) = 0
             vv(0) = 0
-            Select Case EXX
+            Select Case curve
                 Case 1
                     For iring = 1 To nring
-                        vvr(iring) = vorig
+                        vvr(iring) = vtarget
                     Next
-                ' Curve 2: v = vorig·(1 − e^(−5f)) with f = ring·scale/nring; at f = 1 that is
-                ' 99.3% of vorig.
+                ' Curve 2: v = vtarget·(1 − e^(−5f)) with f = ring·scale/nring; at f = 1 that is
+                ' 99.3% of vtarget.
                 Case 2
                     For iring = 1 To nring
-                        fractie = iring * iter1 / nring
-                        vvr(iring) = vorig - (vorig * Exp(-fractie * 5))
+                        fractie = iring * extfactor / nring
+                        vvr(iring) = vtarget - (vtarget * Exp(-fractie * 5))
                     Next
-                ' Curve 3: v grows linearly with f and exceeds vorig beyond f = 1.
+                ' Curve 3: v grows linearly with f and exceeds vtarget beyond f = 1.
                 Case 3
                     For iring = 1 To nring
-                        fractie = iring * iter1 / nring
-                        vvr(iring) = vorig * fractie
+                        fractie = iring * extfactor / nring
+                        vvr(iring) = vtarget * fractie
                     Next
                 Case 4
                     For iring = 1 To nring
                         'test ondulaties
-                        mstar3 = nring * iter1
-                        fractie = iring * iter1 / nring
-                        vvr(iring) = 1 * vorig - vorig * Exp(-fractie * 7)
-                        ' huidig is Integer, so the halfway ring count is rounded: 10 rings at
+                        fractie = iring * extfactor / nring
+                        vvr(iring) = 1 * vtarget - vtarget * Exp(-fractie * 7)
+                        ' halfring is Integer, so the halfway ring count is rounded: 10 rings at
                         ' scale 1 give 5, and rings 6 to 10 then fall off as
-                        ' vorig·e^(−ring·wc·scale/nring).
-                        huidig = nring / (2 * iter1)
-                        If iring > huidig Then
-                            vvr(iring) = vorig * Exp((-iring * wc * iter1) / nring)
+                        ' vtarget·e^(−ring·curvefactor·scale/nring).
+                        halfring = nring / (2 * extfactor)
+                        If iring > halfring Then
+                            vvr(iring) = vtarget * Exp((-iring * curvefactor * extfactor) / nring)
                         End If
                         If vvr(iring) < 0 Then vvr(iring) = 0
                     Next
-                ' Curve 5: v = vorig·f², quadratic in ring number.
+                ' Curve 5: v = vtarget·f², quadratic in ring number.
                 Case 5
                     For iring = 1 To nring
-                        vlin = vorig * iring * iter1 / nring
-                        vvr(iring) = (vlin * vlin) / vorig
+                        vlin = vtarget * iring * extfactor / nring
+                        vvr(iring) = (vlin * vlin) / vtarget
                     Next
                 ' Curve 6 sets mm directly and leaves vvr at 0; the mass solver below runs only
                 ' for curves 1 to 5.
                 Case 6
                     mstar5 = 5 * 10 ^ 8 * msun ' central star(s)
                     For iring = 1 To nring
-                        mstar3 = nring * iter1
-                        fractie = iring * iter1 / nring
+                        fractie = iring * extfactor / nring
                         mm(iring) = 1 * mstar5 - mstar5 * Exp(-fractie * 10)
-                        huidig = nring / (4 * iter1)
-                        If iring > huidig Then
-                            mm(iring) = mstar5 * Exp((-iring * wc * iter1) / nring)
+                        halfring = nring / (4 * extfactor)
+                        If iring > halfring Then
+                            mm(iring) = mstar5 * Exp((-iring * curvefactor * extfactor) / nring)
                         End If
                         If mm(iring) < 0 Then mm(iring) = 0
                         vvr(iring) = 0
@@ -438,7 +435,7 @@ TOET1:
                         angle1 = angle0(iring)
                         angle2 = angle0(iring2)
                         hk0 = 0
-                        hk1 = ((i - 1) * graden * 2) / nstar
+                        hk1 = ((i - 1) * pi * 2) / nstar
                         ' Each pass rewrites x0/y0 for the stars it touches; with angle0 all zero
                         ' every ring's first star ends on the +x axis, and the MOND mass loop
                         ' below reads this layout.
@@ -478,7 +475,7 @@ TOET1:
             '    Now ring masses calculation.
             ' ***********************************************************************
             lijn = 1
-            If EXX < 6 Then
+            If curve < 6 Then
                 Select Case nring
                     Case 1
                         mm(1) = ((vvr(1) * vvr(1)) / dist(1))
@@ -517,7 +514,7 @@ TOET1:
                             ' A negative ring mass (except with the flat curve 1) moves onto the
                             ' next ring out and is zeroed, so the total is kept. Example: 5, −2, 4
                             ' becomes 5, 0, 2.
-                            If mm(iring) < 0 And EXX > 1 Then
+                            If mm(iring) < 0 And curve > 1 Then
                                 If iring < nring Then
                                     mm(iring + 1) = mm(iring + 1) + mm(iring)
                                     mm(iring) = 0
@@ -732,11 +729,11 @@ TOET1:
                 If iring > 0 Then
                     ' Ring area in square light years, π(r² − r_inner²); density is the ring mass
                     ' nstar·mm per ly². Rings at 6000 and 12000 ly span 3.39e8 ly².
-                    area1 = graden * dist(iring - 1) * dist(iring - 1) / (lightyear1 * lightyear1)
-                    area2 = graden * dist(iring) * dist(iring) / (lightyear1 * lightyear1)
+                    area1 = pi * dist(iring - 1) * dist(iring - 1) / (lightyear1 * lightyear1)
+                    area2 = pi * dist(iring) * dist(iring) / (lightyear1 * lightyear1)
                     ringarea = area2 - area1
                 Else
-                    ringarea = graden * dist(iring + 1) * dist(iring + 1) / (lightyear1 * lightyear1) / 4
+                    ringarea = pi * dist(iring + 1) * dist(iring + 1) / (lightyear1 * lightyear1) / 4
                 End If
                 wat1 = ""
                 USINGX(iring, "###", wat1)
@@ -810,7 +807,7 @@ TOET1:
                         m(indexx) = mm(iring)
                         ' Adding π/2 to the position angle starts each star tangent to its ring,
                         ' turning counterclockwise.
-                        hoek = ((i - 1) * graden * 2) / nstar + graden / 2
+                        hoek = ((i - 1) * pi * 2) / nstar + pi / 2
                         vtx = vv(iring) * Cos(hoek)
                         vty = vv(iring) * Sin(hoek)
                         If Abs(vtx) < 0.000000000000001 Then vtx = 0
@@ -826,7 +823,7 @@ TOET1:
 
             ' One Sun orbit. Example: 24000 ly = 2.27e17 km at 250 km/s gives 5.7e15 s, about
             ' 1.8e8 years; 1000 steps make dt about 1.8e5 years.
-            trev = 2 * graden * dist(isun) / vv(isun)
+            trev = 2 * pi * dist(isun) / vv(isun)
             dt = trev / stap
             tdelta = dt
             h = dt
@@ -834,7 +831,7 @@ TOET1:
             wat2 = " dt " + Str(Int(dt / tset))
             hoekdiff = Abs(angle0(2) - angle0(1))
             If hoekdiff <> 0 Then
-                wat3 = "  angle " + Str(Int(hoekdiff * 180 * 1000 / graden) / 1000)
+                wat3 = "  angle " + Str(Int(hoekdiff * 180 * 1000 / pi) / 1000)
             Else
                 wat3 = ""
             End If
