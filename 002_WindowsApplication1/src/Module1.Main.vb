@@ -6,27 +6,27 @@ Partial Module Module1
 
         Dim massdisc As Double
         Dim forceG As Double
-        Dim tteg, c As String
+        Dim tteg, linetext As String
         Dim cangle, phi0, phi1 As Object
         Dim phi, phitarget As Double
-        Dim timemond, timemond2 As Object
+        Dim area1, area2 As Object
         Dim ho As Double
         Dim nstr, ttt, tts, tts3 As String
         Dim curvefactor, value1 As Object
-        Dim temp0, fact, fact2 As Double
-        Dim curve, curvein, error3, deltacalc, alpha0 As Object
+        Dim corrkeuze, fact, fact2 As Double
+        Dim curve, curvein, anglediff, ringarea, ringspacing As Object
         Dim xsum0, ysum0 As Double
         Dim extfactor, extin As Integer
         Dim rmaxly As Long
         Dim rsun As Double
         Dim rsunly As Long
-        Dim distx, disty, neff, nefff, dubble As Double
+        Dim distx, disty, err1, err12, err11 As Double
         Dim skipprompt As Integer
         Dim xsum, ysum As Double
-        Dim targetcolumn, rring, r2, r1 As Object
+        Dim row, rring, r2, r1 As Object
         Dim halfring, star, indx As Integer
         Dim mhole As Double
-        Dim lindex, methin As Integer
+        Dim bhin, methin As Integer
         Dim galmass As Double
         Dim massbulge As Double
         Dim test3a As Object
@@ -35,10 +35,10 @@ Partial Module Module1
         Dim bmp As Bitmap
         Dim ptr, ptr2, ringsext, ptr1, estep As Integer
         Dim pi As Double
-        Dim exper As Object
+        Dim debugmode As Object
         Dim ringstep, rsum As Double
         Dim istep, nringin As Integer
-        Dim rdist, b1, a1 As Double
+        Dim rdist, totay, totax As Double
         Dim nstarin, ring1tel As Integer
         Dim tt3x As String
         Dim loopmode As Object
@@ -51,7 +51,7 @@ Partial Module Module1
         Dim xstar0 As Double
         Dim pictureWidth As Integer
         Dim frac, ystar0 As Double
-        Dim ring, ring2, w1, irc As Object
+        Dim ring, ring2 As Object
 
         indd1 = 0
         RESIZEX(1)
@@ -147,8 +147,8 @@ Start1:
         If totstar > 4000 Then
 
             nstr = Str(totstar)
-            c = "Too many Stars for mass calc (max 4000)" + nstr
-            Form1.LMesg1.Text = c
+            linetext = "Too many Stars for mass calc (max 4000)" + nstr
+            Form1.LMesg1.Text = linetext
             Inkey = ""
 
             Do
@@ -169,15 +169,15 @@ Start1:
 
         tt3x = "# of steps per revolution (Min = 100)"
 
-        lindex = CInt(Val(Form1.TBH.Text))
+        bhin = CInt(Val(Form1.TBH.Text))
 
-        If lindex <= 0 Then
+        If bhin <= 0 Then
             mhole = 0
             istart = 1
         Else
             ' TBH is read in millions of solar masses, so 4 gives 8e36 kg. Zero or less means no
             ' hole, and the table then starts at ring 1.
-            mhole = lindex * msun * 1000000.0
+            mhole = bhin * msun * 1000000.0
             istart = 0
         End If
 
@@ -241,10 +241,10 @@ Start1:
             curve = 1
         End If
 
-        c = Form1.TMOND.Text
+        linetext = Form1.TMOND.Text
         tt3x = "Mond (Y or N) "
         TestTab(tt3x, tt3x, 52)
-        tt3x = tt3x + c
+        tt3x = tt3x + linetext
 
         ' Only the exact text "Off" disables MOND.
         If Form1.TMOND.Text = "Off" Then
@@ -255,10 +255,10 @@ Start1:
         End If
 
         If mond = 1 Then
-            c = Form1.TMinit.Text
+            linetext = Form1.TMinit.Text
             tt3x = "Mond Initialisation (Y or N) "
             TestTab(tt3x, tt3x, 52)
-            If c = "No" Then
+            If linetext = "No" Then
                 mondini = 0
             Else
                 mondini = 1
@@ -292,13 +292,13 @@ Start1:
 
         ' This scales the ring indices so the outermost ring lands on dmax. With 10 rings and a
         ' 60000 ly disc, ring k lies at 6000*k ly before rounding.
-        alpha0 = dmax / dist(nring)
+        ringspacing = dmax / dist(nring)
 
         isun = 1
 
         For ring = 1 To nring
 
-            dist(ring) = dist(ring) * alpha0
+            dist(ring) = dist(ring) * ringspacing
             ' The radius is rounded down to a whole multiple of 10 light-years.
             dist(ring) = 10 * Int(dist(ring) / lightyear1 / 10) * lightyear1
 
@@ -400,8 +400,8 @@ Start1:
                 Next ring
         End Select
 
-        b1 = 0
-        a1 = 0
+        totay = 0
+        totax = 0
 
         For ring = 1 To nring
 
@@ -425,7 +425,7 @@ Start1:
                     phi = (star - 1) * pi * 2 / nstar
 
                     ' The probe star of each ring sits on the x axis at angle 0, so its radial
-                    ' pull is the x sum alone. Ring symmetry should leave b1 near zero.
+                    ' pull is the x sum alone. Ring symmetry should leave totay near zero.
                     x0(ptr1) = r1 * Cos(phitarget)
                     y0(ptr1) = r1 * Sin(phitarget)
 
@@ -462,8 +462,8 @@ Start1:
 
                 Next star
 
-                a1 = a1 + xsum
-                b1 = b1 + ysum
+                totax = totax + xsum
+                totay = totay + ysum
 
                 faa(ring, ring2) = xsum
 
@@ -471,11 +471,11 @@ Start1:
 
         Next ring
 
-        tteg = "sum of ax " + Str(a1) + "  sum of ay " + Str(b1)
+        tteg = "sum of ax " + Str(totax) + "  sum of ay " + Str(totay)
 
         Form3Mesg(0, tteg)
 
-        targetcolumn = 1
+        row = 1
 
         If curve < 6 Then
 
@@ -612,8 +612,8 @@ Start1:
             Form1.Command_Continue.Visible = True
 
             indx = 0
-            exper = 0
-            temp0 = 1
+            debugmode = 0
+            corrkeuze = 1
 
             If ring1tel = 1 Then
                 ho2 = 1.6E+09F / (G * msun * monda0)
@@ -623,26 +623,26 @@ Start1:
 
             ' The error history starts at 1e8 so the first passes cannot trip the rising-error or
             ' unchanged-error exits.
-            neff = 100000000.0
-            nefff = neff
+            err1 = 100000000.0
+            err12 = err1
 
 Start45:
 
-            dubble = nefff
-            nefff = neff
-            neff = 0
+            err11 = err12
+            err12 = err1
+            err1 = 0
 
-            For w1 = 1 To nring
+            For ring = 1 To nring
 
                 xsum = 0
                 ysum = 0
 
-                For irc = 1 To nring
+                For ring2 = 1 To nring
 
                     For star = 1 To nstar
 
-                        ptr2 = (irc - 1) * nstar + star
-                        ptr1 = (w1 - 1) * nstar + 1
+                        ptr2 = (ring2 - 1) * nstar + star
+                        ptr1 = (ring - 1) * nstar + 1
 
                         If ptr1 <> ptr2 Then
 
@@ -652,10 +652,10 @@ Start45:
                             rsum = distx * distx + disty * disty
                             rdist = Sqrt(rsum)
 
-                            If mm(irc) > 0 Then
-                                forceG = Sqrt(G * mm(irc) * monda0 / rsum)
+                            If mm(ring2) > 0 Then
+                                forceG = Sqrt(G * mm(ring2) * monda0 / rsum)
                             Else
-                                forceG = -Sqrt(-G * mm(irc) * monda0 / rsum)
+                                forceG = -Sqrt(-G * mm(ring2) * monda0 / rsum)
                             End If
 
                             xsum0 = forceG * distx / rdist
@@ -668,11 +668,11 @@ Start45:
 
                     Next star
 
-                Next irc
+                Next ring2
 
-                temp = vvr(w1) * vvr(w1) / dist(w1)
+                temp = vvr(ring) * vvr(ring) / dist(ring)
 
-                forceG = -Sqrt(mhole * G * monda0 / (dist(w1) * dist(w1)))
+                forceG = -Sqrt(mhole * G * monda0 / (dist(ring) * dist(ring)))
 
                 xsum = xsum + forceG
 
@@ -693,25 +693,25 @@ Start45:
                     fact = 0.5
                 End If
 
-                If exper = 1 Then
+                If debugmode = 1 Then
                     tteg = "fx" + Str(xsum) + " fy" + Str(ysum)
                     tteg = tteg + " cor1"
                     USINGX(fact, "###.####", tteg)
                 End If
 
                 ' Speed follows from v = sqrt(|a| * r).
-                v(w1) = Sqrt(Abs(xsum) * dist(w1))
+                v(ring) = Sqrt(Abs(xsum) * dist(ring))
 
-                neff = neff + (vvr(w1) - v(w1)) * (vvr(w1) - v(w1))
+                err1 = err1 + (vvr(ring) - v(ring)) * (vvr(ring) - v(ring))
 
                 ' With MOND initialisation off, the first pass replaces the target curve with the
                 ' computed one. Later passes measure change against that curve, while this pass's
-                ' neff still uses the original target.
+                ' err1 still uses the original target.
                 If indx = 0 And mondini = 0 Then
-                    vvr(w1) = v(w1)
+                    vvr(ring) = v(ring)
                 End If
 
-                fact2 = v(w1) / vvr(w1)
+                fact2 = v(ring) / vvr(ring)
 
                 If fact2 > 1.5 Then
                     fact2 = 1.5
@@ -721,32 +721,32 @@ Start45:
                     fact2 = 0.5
                 End If
 
-                m(w1) = mm(w1)
+                m(ring) = mm(ring)
 
-                ' temp0 stays 1 in this routine, so corr always takes fact and fact2 only feeds
-                ' the exper output.
-                If temp0 = 1 Then
-                    corr(w1) = fact
+                ' corrkeuze stays 1 in this routine, so corr always takes fact and fact2 only
+                ' feeds the debugmode output.
+                If corrkeuze = 1 Then
+                    corr(ring) = fact
                 Else
-                    corr(w1) = fact2
+                    corr(ring) = fact2
                 End If
 
-                If exper = 1 Then
+                If debugmode = 1 Then
                     tteg = " cor2"
                     USINGX(fact2, "###.####", tteg)
                 End If
 
-                If exper = 1 Then
+                If debugmode = 1 Then
                     tteg = "vvr"
-                    value1 = vvr(w1)
+                    value1 = vvr(ring)
                     USINGX(value1, "#####.##", tteg)
                     tteg = tteg + " vx"
-                    value1 = v(w1)
+                    value1 = v(ring)
                     USINGX(value1, "#####.##", tteg)
-                    tteg = tteg + " m" + Str(mm(w1) / msun) + "mm" + Str(mm(w1) / msun)
+                    tteg = tteg + " m" + Str(mm(ring) / msun) + "mm" + Str(mm(ring) / msun)
                 End If
 
-            Next w1
+            Next ring
 
             If loopmode = -1 Then
                 indx = loopmode
@@ -758,14 +758,14 @@ Start45:
             ' The progress display refreshes only every 10 passes.
             If indx Mod 10 = 0 Then
                 Form1.TLoop.Text = CStr(indx)
-                Form1.Terror.Text = CStr(Int(Sqrt(neff) * 1000) / 1000)
+                Form1.Terror.Text = CStr(Int(Sqrt(err1) * 1000) / 1000)
                 Application.DoEvents()
             End If
 
             ' The iteration stops when the summed squared speed error is unchanged to three
             ' decimals, after 1000 passes, when the error rises twice in a row, on Stop, or when
             ' loopmode is -1.
-            If Int(neff * 1000) = Int(nefff * 1000) Then
+            If Int(err1 * 1000) = Int(err12 * 1000) Then
                 GoTo 567
             End If
 
@@ -773,13 +773,13 @@ Start45:
                 GoTo 567
             End If
 
-            If neff > nefff And nefff > dubble Then
+            If err1 > err12 And err12 > err11 Then
 
                 tt3x = ""
 
-                For w1 = 1 To nring
-                    tt3x = tt3x + Str(Int(mm(w1) / msun))
-                Next w1
+                For ring = 1 To nring
+                    tt3x = tt3x + Str(Int(mm(ring) / msun))
+                Next ring
 
                 GoTo 567
 
@@ -789,46 +789,46 @@ Start45:
                 GoTo 567
             End If
 
-            For w1 = 1 To nring
+            For ring = 1 To nring
 
-                If mm(w1) > 0 Then
+                If mm(ring) > 0 Then
 
-                    If corr(w1) > 0 Then
+                    If corr(ring) > 0 Then
                         ' A positive ring mass is divided by the acceleration ratio. With fact = 2
                         ' the mass is halved, but the deep-MOND pull only drops by a factor of
                         ' about 1.41, so each pass is a damped step toward the target.
-                        mm(w1) = mm(w1) / corr(w1)
+                        mm(ring) = mm(ring) / corr(ring)
                     Else
-                        mm(w1) = mm(w1) / corr(w1)
+                        mm(ring) = mm(ring) / corr(ring)
                     End If
 
                 Else
 
                     ' A negative mass is flipped positive and shrunk by 10. Anything under one
                     ' solar mass is dropped to zero.
-                    mm(w1) = -mm(w1) / 10
+                    mm(ring) = -mm(ring) / 10
 
-                    If Abs(mm(w1)) < msun Then
-                        mm(w1) = 0
+                    If Abs(mm(ring)) < msun Then
+                        mm(ring) = 0
                     End If
 
                 End If
 
-            Next w1
+            Next ring
 
             GoTo Start45
 
 567:
 
             Form1.TLoop.Text = Str(indx)
-            Form1.Terror.Text = CStr(Int(Sqrt(neff) * 1000) / 1000)
+            Form1.Terror.Text = CStr(Int(Sqrt(err1) * 1000) / 1000)
             Form1.Command_Continue.Visible = False
 
             Application.DoEvents()
 
-            For w1 = 1 To nring
-                vv(w1) = v(w1)
-            Next w1
+            For ring = 1 To nring
+                vv(ring) = v(ring)
+            Next ring
 
         End If
 
@@ -846,23 +846,23 @@ Start45:
 
         tteg = "grc  v target  v calc     m in m0   dens in ly  r in ly"
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         For ring = istart To nring
 
             If ring > 0 Then
 
-                timemond = pi * dist(ring - 1) * dist(ring - 1) / (lightyear1 * lightyear1)
+                area1 = pi * dist(ring - 1) * dist(ring - 1) / (lightyear1 * lightyear1)
 
-                timemond2 = pi * dist(ring) * dist(ring) / (lightyear1 * lightyear1)
+                area2 = pi * dist(ring) * dist(ring) / (lightyear1 * lightyear1)
 
-                deltacalc = timemond2 - timemond
+                ringarea = area2 - area1
 
             Else
 
                 ' The hole row uses a quarter of the first ring's disc area as its area.
-                deltacalc = pi * dist(ring + 1) * dist(ring + 1) / (lightyear1 * lightyear1) / 4
+                ringarea = pi * dist(ring + 1) * dist(ring + 1) / (lightyear1 * lightyear1) / 4
 
             End If
 
@@ -881,7 +881,7 @@ Start45:
                 value1 = mm(ring) * nstar / msun
                 USINGX(value1, "##############", tteg)
 
-                value1 = mm(ring) * nstar / (deltacalc * msun)
+                value1 = mm(ring) * nstar / (ringarea * msun)
                 USINGX(value1, "######.##", tteg)
 
             Else
@@ -890,7 +890,7 @@ Start45:
                 value1 = mm(ring) * 1 / msun
                 USINGX(value1, "##############", tteg)
 
-                value1 = mm(ring) * 1 / (deltacalc * msun)
+                value1 = mm(ring) * 1 / (ringarea * msun)
                 USINGX(value1, "######.##", tteg)
 
             End If
@@ -898,18 +898,18 @@ Start45:
             value1 = dist(ring) / lightyear1
             USINGX(value1, "##########", tteg)
 
-            Form3Mesg(targetcolumn, tteg)
-            targetcolumn = targetcolumn + 1
+            Form3Mesg(row, tteg)
+            row = row + 1
 
             ' The row index is capped so later summary rows stay on the message area.
-            If targetcolumn > 29 Then
-                targetcolumn = 29
+            If row > 29 Then
+                row = 29
             End If
 
         Next ring
 
-        If targetcolumn > 25 Then
-            targetcolumn = 25
+        If row > 25 Then
+            row = 25
         End If
 
         tt3x = "# ring" + Str(nring)
@@ -929,8 +929,8 @@ Start45:
         tteg = tteg + tts
         tteg = tteg + tts3
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         tteg = "m standard disc in m0"
 
@@ -942,8 +942,8 @@ Start45:
         value1 = massdisc / msun / powerten
         USINGX(value1, "###.000", tteg)
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         tteg = "m extended disc in m0"
 
@@ -954,8 +954,8 @@ Start45:
         value1 = totmass / msun / powerten
         USINGX(value1, "###.000", tteg)
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         test3a = mm(isun)
 
@@ -969,8 +969,8 @@ Start45:
         value1 = test3a / msun / powerten
         USINGX(value1, "###.000", tteg)
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         If totstar <= 1000 Then
 
@@ -1024,18 +1024,18 @@ Start45:
 
         tts = " dt " + Str(Int(dt / year1))
 
-        error3 = Abs(angle0(2) - angle0(1))
+        anglediff = Abs(angle0(2) - angle0(1))
 
-        If error3 <> 0 Then
-            tts3 = "  angle " + Str(Int(error3 * 180 * 1000 / pi) / 1000)
+        If anglediff <> 0 Then
+            tts3 = "  angle " + Str(Int(anglediff * 180 * 1000 / pi) / 1000)
         Else
             tts3 = ""
         End If
 
         tteg = ttt + tts + tts3
 
-        Form3Mesg(targetcolumn, tteg)
-        targetcolumn = targetcolumn + 1
+        Form3Mesg(row, tteg)
+        row = row + 1
 
         VBColor(Gray)
         VBColor(White)
@@ -1047,18 +1047,18 @@ Start45:
 
             nstr = Str(totstar)
 
-            c = "Too many Stars for simulation (max 1000)" + nstr
+            linetext = "Too many Stars for simulation (max 1000)" + nstr
 
-            Form1.LMesg1.Text = c
+            Form1.LMesg1.Text = linetext
             Form1.Command_Start.Visible = False
 
         ElseIf totmass = 0 Then
 
             nstr = Str(totmass / msun)
 
-            c = "Total mass Galaxy too low = " + nstr
+            linetext = "Total mass Galaxy too low = " + nstr
 
-            Form1.LMesg1.Text = c
+            Form1.LMesg1.Text = linetext
             Form1.Command_Start.Visible = False
 
         Else
