@@ -959,8 +959,7 @@ TOET1:
     ''' the central mass (i = 0) is black.
     ''' </summary>
     Sub DISPLAY(i, colourk, mybitmap)
-        Dim ix, colour1, x, y As Object
-        ix = Int((i - 1) / nstar)
+        Dim colour1, x, y As Object
         colour1 = ((colourk Mod 15) + 1)
         If i = 0 Then colour1 = 0
         x = ((x0(i) - x0(0)) * mulx / dmax) + centerx
@@ -1497,12 +1496,7 @@ TOET1:
     ''' Draws a 2×2 dot; points on the left or top edge or within 2 pixels of the right or bottom
     ''' edge are skipped, which keeps the dot inside the bitmap.
     ''' </summary>
-    Sub Pset(x1, y1, kleur, mybitmap)
-        Dim x, y As Object
-        x = mybitmap.Width - x1
-        y = mybitmap.Height - y1
-        x = x1
-        y = y1
+    Sub Pset(x, y, kleur, mybitmap)
         ' draw a dot of 2 x 2 pixels
         If x < mybitmap.Width - 2 And y < mybitmap.Height - 2 And x > 0 And y > 0 Then
             mybitmap.SetPixel(x, y, kleur)

@@ -147,7 +147,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Command_Start.Click
+    Private Sub Command_Start_Click(sender As Object, e As EventArgs) Handles Command_Start.Click
         Inkey = Command_Start.Text
         ' Inkey takes the caption before the check, so any other caption only updates Inkey.
         If Inkey = "Start" Then
@@ -193,7 +193,7 @@ Public Class Form1
         initc = 1
     End Sub
 
-    Private Sub TBH_TextClick(sender As Object, e As EventArgs) Handles TBH.Click
+    Private Sub TBH_Click(sender As Object, e As EventArgs) Handles TBH.Click
         ' Empty text becomes "0" without setting initc. Text that Main reads as 0 becomes "1", and
         ' other values stay as they are.
         If TBH.Text = "" Then
@@ -292,7 +292,7 @@ Public Class Form1
     End Sub
 
 
-    Private Sub TPPtrace_TextChanged(sender As Object, e As EventArgs) Handles TPPtrace.Click
+    Private Sub TPPtrace_Click(sender As Object, e As EventArgs) Handles TPPtrace.Click
         If TPPtrace.Text = "1" Then TPPtrace.Text = "0" Else TPPtrace.Text = "1"
         If LMesg1.Text = "Continue ?" Then initc = 1
     End Sub

@@ -13,36 +13,35 @@ Partial Module Module1
     Public amax As Object ' maximal accel.
 
     Public Sub DISPLAY0(ByVal mybitmap As Object)  ' used for the PP methode
-        Dim ipixel, jpixel, ks, i, ikleur As Integer
-        Dim i1 As Integer
-        i1 = Val(Form2.Tndisp.Text)
-        If i1 = 0 Then i1 = 1
+        Dim index, iring, ks, i, ikleur As Integer
+        Dim ndisp As Integer
+        ndisp = Val(Form2.Tndisp.Text)
+        If ndisp = 0 Then ndisp = 1
         ' Only every ks-th star of each ring is drawn, and its colour is its slot among the drawn
         ' ones. Example: nstar = 12, Tndisp = 4 gives ks = 3, so stars 0, 3, 6, 9 get colours 0 to
         ' 3.
-        ks = Int(nstar / i1)
+        ks = Int(nstar / ndisp)
         If ks = 0 Then ks = ks + 1
         For i = istart To totstar
-            ' Stars 1 to totstar are stored ring by ring, nstar per ring. ipixel is the index
-            ' within the ring.
-            jpixel = Int((i - 1) / nstar)
-            ipixel = i - jpixel * nstar - 1
-            ikleur = Int(ipixel / ks)
-            If ipixel Mod ks = 0 Or i = 0 Then Call DISPLAY(i, ikleur, mybitmap)
+            ' Stars 1 to totstar are stored ring by ring, nstar per ring; index counts within the
+            ' ring.
+            iring = Int((i - 1) / nstar)
+            index = i - iring * nstar - 1
+            ikleur = Int(index / ks)
+            If index Mod ks = 0 Or i = 0 Then Call DISPLAY(i, ikleur, mybitmap)
         Next i
     End Sub
 
     Public Sub DISPLAY(ByVal i, ByVal colourk, ByVal mybitmap) ' only valid for PP
-        Dim kring, kr, icolour As Object
-        kring = Int((i - 1) / nstar)
+        Dim x, y, icolour As Object
         ' Colours cycle 1 to 15, and colour 0 is kept for star 0.
         icolour = colourk Mod 15 + 1
         If i = 0 Then icolour = 0
         ' Positions are plotted relative to star 0, so it stays at centerx, centery. Screen y
-        ' grows downward, so y is flipped. kring is reused as the pixel row.
-        kr = (x0(i) - x0(0)) * mulx / dmax + centerx
-        kring = centery - (y0(i) - y0(0)) * mulx / dmax
-        Call Pset(kr, kring, QBcolor(icolour), mybitmap)
+        ' grows downward, so y is flipped.
+        x = (x0(i) - x0(0)) * mulx / dmax + centerx
+        y = centery - (y0(i) - y0(0)) * mulx / dmax
+        Call Pset(x, y, QBcolor(icolour), mybitmap)
     End Sub
 
     Public Sub DISPLAY1(ByRef ind1 As Object, ByVal txt As Object)

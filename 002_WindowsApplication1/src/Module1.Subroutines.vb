@@ -204,20 +204,15 @@ Partial Module Module1
         End Select
     End Sub
 
-    Sub Pset(ByVal x1 As Object, ByVal y1 As Object, ByVal kleur As Object, ByVal mybitmap As Object)
+    Sub Pset(ByVal x As Object, ByVal y As Object, ByVal kleur As Object, ByVal mybitmap As Object)
 
-        Dim yy = mybitmap.Width - x1
-        Dim xx = mybitmap.Height - y1
-        yy = x1
-        xx = y1
+        If x < mybitmap.Width - 2 And y < mybitmap.Height - 2 And x > 0 And y > 0 Then
 
-        If yy < mybitmap.Width - 2 And xx < mybitmap.Height - 2 And yy > 0 And xx > 0 Then
+            mybitmap.SetPixel(x, y, kleur)
+            mybitmap.SetPixel(x + 1, y, kleur)
 
-            mybitmap.SetPixel(yy, xx, kleur)
-            mybitmap.SetPixel(yy + 1, xx, kleur)
-
-            mybitmap.SetPixel(yy, xx + 1, kleur)
-            mybitmap.SetPixel(yy + 1, xx + 1, kleur)
+            mybitmap.SetPixel(x, y + 1, kleur)
+            mybitmap.SetPixel(x + 1, y + 1, kleur)
         End If
     End Sub
 
