@@ -67,17 +67,16 @@ Module Module1
         ' stopped.
         Dim force, hk0, hk1, vs, corrkeuze, factor, factor1 As Double
         Dim ax, ay, rsun, dx, dy, err1, err12, err11, sum1x, sum1y As Double
-        Dim mstar4, dum1, totring2, totring1, pi, formstart As Double
+        Dim mstar4, totring2, totring1, pi As Double
         Dim afst2, dist1, totax, totay, xpos, ypos, vlin, fractie, tset As Double
         Dim linetext, wat, wat1, wat2, wat3, wat4, wat5 As String
         Dim hoek, angle1, angle2, area1, area2, curvefactor, skipwat, curve, curvein As Object
-        Dim hoekdiff, ringarea, inc, lijn, distr, xr, xr2, mstar2, monda0in As Object
+        Dim hoekdiff, ringarea, inc, lijn, distr, xr, xr2, monda0in As Object
         Dim arrow1, debugmode, loop1, vin, vtarget, vsdisc, vtx, vty As Object
         Dim iring, iring2 As Object
         Dim rmax, radius As Long, mstar5 As Double
         Dim extfactor, extin, laatmessage, stap1, halfring, i, tel, bhin, runge, methode As Integer
         Dim indexx, index1, index2, stap, telrun, ringin, istar, loopflag, vsign As Integer
-        Dim cycledisc As Single
         Dim breedte As Integer
         Form1.Show()
         Form3.Show()
@@ -110,11 +109,9 @@ TOET1:
             '******************************************************************
             '      test tryout different massa
             '*****************************************************************
-            dum1 = 2.2E+41
             msun = 2.0 * 10 ^ 30 'zonnemassa in kilogrammen
             tset = 365.25 * 24 * 3600 'seconds in 1 year orbit
             initc = 0
-            cycledisc = 55 '** aantal cycli in 1 orbit of disc
             pi = (Atan(1) * 4)
 
             height1 = Form2.PictureBox1.Height
@@ -297,7 +294,6 @@ TOET1:
             '     Define Ring characterics
             '****************************************************************
 
-            formstart = Int(250 / nring)
 
 
             '****************************************************************
@@ -788,13 +784,12 @@ TOET1:
             USINGX(skipwat, "###.000", wat1)
             Call Form3Mesg(lijn, wat1)
             lijn = lijn + 1
-            mstar2 = mm(isun)
 
             wat1 = "m sun in m0          "
             skipwat = mm(isun) / msun
             USINGX(skipwat, "#############", wat1)
             wat1 = wat1 + "       in 10^10 * m0"
-            skipwat = mstar2 / msun / powerten
+            skipwat = mm(isun) / msun / powerten
             USINGX(skipwat, "###.000", wat1)
             Call Form3Mesg(lijn, wat1)
             lijn = lijn + 1
@@ -1166,7 +1161,6 @@ TOET1:
     Sub METHODE2(mybitmap)
         Dim a, vfi2, cyc0, t4, dx, dy, dist1, vdd2, j, i As Object
         Dim time1, time2, timelast As Object
-        Dim Term As String
 
         ' ******* PROGRAM LOOP ****************
         ' ***************************************************************
@@ -1175,7 +1169,6 @@ TOET1:
         timelast = 0
         cyc0 = 0
         Form2.Tcycle.Text = CStr(cyc0)
-        Term = "Runge Kutta k1,k2,k3,k4 "
 
         Do
             sdt = sdt + dt

@@ -51,12 +51,11 @@ Public Class Form1
         QBcolor(15) = Color.White
         ' Three columns of text boxes at x = 60, 152 and 244. Each label ends 5 px left of its
         ' box, e.g. Lnring width 34 gives left = 60 - 34 - 5 = 21.
-        Dim Left1, Left2, Left3, hmarge, DTop, vstep As Integer
+        Dim Left1, Left2, Left3, hmarge, vstep As Integer
         Left1 = 60
         Left2 = Left1 + 92
         Left3 = Left2 + 92
         hmarge = 5
-        DTop = 90
         vstep = 34
         Tnring.Left = Left1
         Tmethode.Left = Left1
@@ -97,7 +96,6 @@ Public Class Form1
         Lerror.Left = Left3 - Lerror.Width - hmarge
         Dim DTop0 As Integer
         DTop0 = 90
-        vstep = 34
         ' Rows start at y = 90 and step 34 px (90, 124, 158, 192, 226, 260), with labels 1 px
         ' lower. Target sits one step above, at 56.
         Tnring.Top = DTop0
@@ -205,8 +203,6 @@ Public Class Form1
     End Sub
 
     Private Sub Tcurve_Click(sender As Object, e As EventArgs) Handles Tcurve.Click
-        Dim TC
-        TC = Val(Tcurve.Text)
         initc = 1
     End Sub
 

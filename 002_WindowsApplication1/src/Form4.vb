@@ -51,27 +51,13 @@ Public Class Form4
     ''' pass finished and Endst exited.
     ''' </summary>
     Private Sub BackgroundWorker1_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        Dim BW1 As System.ComponentModel.BackgroundWorker
-        Dim Msg As String
-        Dim Trace As Integer
-        BW1 = sender
-        Trace = 0
-        If (trace_pp = 1) Then Trace = 1
         state2(2) = 0
-        If (Trace = 1) Then
-            Msg = " BackgroundWorker1  np" & Str(np) & " " & Str(npl(2)) & " state" & Str(state1(2))
-            If (trace_pp = 1) Then
-            End If
-        End If
         Do
             If (state1(2) = StartSt) Then
                 state2(2) = ActiveSt
                 ' The start flag is cleared before computing, so a start set during the run
                 ' triggers one more pass.
                 state1(2) = 0
-                If (Trace = 1) Then
-
-                End If
 
                 ' Records the process count this pass runs with.
                 If (np <> npl(2)) Then npl(2) = np
@@ -101,24 +87,12 @@ Public Class Form4
     ''' </summary>
     Private Sub BackgroundWorker2_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker2.DoWork
 
-        Dim BW2 As System.ComponentModel.BackgroundWorker
-        Dim Trace As Integer
-        BW2 = sender
-        Trace = 0
-        If (trace_pp = 1) Then Trace = 1
         state2(3) = 0
-
-        If (Trace = 1) Then
-
-        End If
 
         Do
             If (state1(3) = StartSt) Then
                 state2(3) = ActiveSt
                 state1(3) = 0
-                If (Trace = 1) Then
-
-                End If
 
                 If (np <> npl(3)) Then npl(3) = np
 
@@ -146,24 +120,12 @@ Public Class Form4
     ''' </summary>
     Private Sub BackgroundWorker3_DoWork(sender As System.Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker3.DoWork
 
-        Dim BW3 As System.ComponentModel.BackgroundWorker
-        Dim Trace As Integer
-        BW3 = sender
-        Trace = 0
-        If (trace_pp = 1) Then Trace = 1
         state2(4) = 0
-
-        If (Trace = 1) Then
-
-        End If
 
         Do
             If (state1(4) = StartSt) Then
                 state2(4) = ActiveSt
                 state1(4) = 0
-                If (Trace = 1) Then
-
-                End If
 
 
                 If (np <> npl(4)) Then npl(4) = np

@@ -27,22 +27,19 @@ Partial Module Module1
         Dim halfring, star, indx As Integer
         Dim mhole As Double
         Dim bhin, methin As Integer
-        Dim galmass As Double
         Dim massbulge As Double
-        Dim test3a As Object
         Dim totmass As Double
         Dim a0in, ho2 As Object
         Dim bmp As Bitmap
-        Dim ptr, ptr2, ringsext, ptr1, estep As Integer
+        Dim ptr, ptr2, ptr1, estep As Integer
         Dim pi As Double
         Dim debugmode As Object
-        Dim ringstep, rsum As Double
+        Dim rsum As Double
         Dim istep, nringin As Integer
         Dim rdist, totay, totax As Double
         Dim nstarin, ring1tel As Integer
         Dim tt3x As String
         Dim loopmode As Object
-        Dim startangle As Single
         Dim vin, vtarget As Object
         Dim vsign As Integer
         Dim vvhole As Object
@@ -72,12 +69,10 @@ Start1:
         dmax = rmaxly * lightyear1
         ' G is in km^3/(kg*s^2), so distances are in km, speeds in km/s and masses in kg.
         G = 6.67E-20
-        galmass = 2.2E+41
         msun = 2.0E+30
         ' A year of 365.25 days is 31557600 seconds.
         Dim year1 As Double = 31557600.0
         initc = 0
-        startangle = 55
         pi = Atan(1) * 4
 
         height1 = Form2.PictureBox1.Height
@@ -274,8 +269,6 @@ Start1:
             loopmode = Val(Form1.TLoop.Text)
         End If
 
-        ringstep = Int(250 / nring)
-
         dist(0) = 0
         x0(0) = 0
         y0(0) = 0
@@ -363,7 +356,6 @@ Start1:
                 Next ring
             Case 4
                 For ring = 1 To nring
-                    ringsext = nring * extfactor
                     frac = ring * extfactor / nring
                     vvr(ring) = 1 * vtarget - vtarget * Exp(-frac * 7)
                     halfring = nring / (2 * extfactor)
@@ -386,7 +378,6 @@ Start1:
             Case 6
                 massbulge = 500000000.0 * msun
                 For ring = 1 To nring
-                    ringsext = nring * extfactor
                     frac = ring * extfactor / nring
                     mm(ring) = 1 * massbulge - massbulge * Exp(-frac * 10)
                     halfring = nring / (4 * extfactor)
@@ -886,7 +877,6 @@ Start45:
 
             Else
 
-                tteg = tteg
                 value1 = mm(ring) * 1 / msun
                 USINGX(value1, "##############", tteg)
 
@@ -957,8 +947,6 @@ Start45:
         Form3Mesg(row, tteg)
         row = row + 1
 
-        test3a = mm(isun)
-
         tteg = "m sun in m0          "
 
         value1 = mm(isun) / msun
@@ -966,7 +954,7 @@ Start45:
 
         tteg = tteg + "       in 10^10 * m0"
 
-        value1 = test3a / msun / powerten
+        value1 = mm(isun) / msun / powerten
         USINGX(value1, "###.000", tteg)
 
         Form3Mesg(row, tteg)

@@ -4,8 +4,6 @@ Partial Module Module1
     Public Sub RESIZEX(ByVal scale1)
 
 
-        Dim pvar = 0
-
         Dim varN = 20
         Form2.PictureBox1.Top = 1 + varN
         Form2.PictureBox1.Left = 1

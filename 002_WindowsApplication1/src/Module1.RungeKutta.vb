@@ -37,7 +37,6 @@ Partial Module Module1
         Dim cvalues As String
 
         Form2.Tcycle.Text = ttel
-        Dim methodname As String = "Runge Kutta k1,k2,k3,k4 "
         '*******************************************************************
         '*******************************************************************
         'start DO loop
@@ -264,7 +263,7 @@ Partial Module Module1
             Form2.PictureBox1.Image = mybitmap  '(change from 0003.2010) '0003 april 2010
             ' Angle in degrees is sdt*360/trev, truncated to two decimals. For example, sdt equal
             ' to a quarter of trev shows 90.
-            cvalues = [Str]((Int(sdt * 360 * 100 / trev)) / 100)
+            cvalues = Str((Int(sdt * 360 * 100 / trev)) / 100)
 
             Form2.TAngle.Text = cvalues
         End If
@@ -272,7 +271,7 @@ Partial Module Module1
         ttel = ttel + 1 'cycles
         Form2.Tcycle.Text = ttel
         ' The running time is truncated to tenths: a time of 12.37 shows 12.3.
-        Form2.Ttime.Text = [Str]((Int(ttee * 10)) / 10) ' running time
+        Form2.Ttime.Text = Str((Int(ttee * 10)) / 10) ' running time
         '////////////////////////////////////////////////////////////////////////////
         System.Windows.Forms.Application.DoEvents()     ' allow the user to input "end" (STOP)
         ' End terminates the whole application at once.

@@ -14,8 +14,7 @@ Partial Module Module1
         Dim t31 As Object
         counter = 0
         Form2.Tcycle.Text = counter
-        Dim timetext1, timetext2 As String
-        timetext1 = "Runge Kutta k1,k2,k3,k4 "
+        Dim timetext2 As String
         Dim halley As Object = 0
         While True
             sdt += dt
