@@ -71,12 +71,9 @@ Module Module2
     Private Sub Assign(npreq1)
         Dim msg As String
         Dim i As Object
-        Dim trace_pp1 As Integer
-        trace_pp1 = 0
 
 
-        If trace_pp = 1 Then trace_pp1 = 1
-        If trace_pp1 = 1 Then
+        If trace_pp = 1 Then
             msg = "Assign np " & Str(np) & " npreq" & Str(npreq1)
             If trace_pp = 1 Then DISPLAY1(indd1, msg)
         End If
@@ -93,24 +90,24 @@ Module Module2
                     Case 1
                         npl(i) = npreq1
 
-                        If trace_pp1 = 1 Then msg = "Assign " & Str(i)
+                        If trace_pp = 1 Then msg = "Assign " & Str(i)
 
                     Case 2
                         npl(i) = npreq1
                         ' RunWorkerAsync raises InvalidOperationException on a busy worker, so the
                         ' workers started here must be idle. The argument passes the slot number.
                         Form4.BackgroundWorker1.RunWorkerAsync(i)
-                        If trace_pp1 = 1 Then msg = "Assign " & Str(i)
+                        If trace_pp = 1 Then msg = "Assign " & Str(i)
 
                     Case 3
                         npl(i) = npreq1
                         Form4.BackgroundWorker2.RunWorkerAsync(i)
-                        If trace_pp1 = 1 Then msg = "Assign " & Str(i)
+                        If trace_pp = 1 Then msg = "Assign " & Str(i)
 
                     Case 4
                         npl(i) = npreq1
                         Form4.BackgroundWorker3.RunWorkerAsync(i)
-                        If trace_pp1 = 1 Then msg = "Assign " & Str(i)
+                        If trace_pp = 1 Then msg = "Assign " & Str(i)
 
                 End Select
                 If msg <> "" Then
@@ -123,7 +120,7 @@ Module Module2
         ' np takes the request even when nothing was started, and values above 4 start nothing.
         np = npreq1
 
-        If trace_pp1 = 1 Then
+        If trace_pp = 1 Then
             msg = "Assign np " & Str(np) & " npreq1" & Str(npreq1)
             If trace_pp = 1 Then DISPLAY1(indd1, msg)
         End If
@@ -139,12 +136,10 @@ Module Module2
     ''' </summary>
     Public Sub Cancel(npreq1)
         Dim msg As String
-        Dim i, trace_pp1 As Integer
-        trace_pp1 = 0
+        Dim i As Integer
 
 
-        If trace_pp = 1 Then trace_pp1 = 1
-        If trace_pp1 = 1 Then
+        If trace_pp = 1 Then
             msg = "Cancel   np " & Str(np) & Str(npreq1)
             If trace_pp = 1 Then DISPLAY1(indd1, msg)
         End If
@@ -157,19 +152,19 @@ Module Module2
                 Select Case i
                     Case 1
                         state1(i) = CancelSt
-                        If trace_pp1 = 1 Then msg = "Cancel " & Str(i)
+                        If trace_pp = 1 Then msg = "Cancel " & Str(i)
 
                     Case 2
                         state1(i) = CancelSt
-                        If trace_pp1 = 1 Then msg = "Cancel " & Str(i)
+                        If trace_pp = 1 Then msg = "Cancel " & Str(i)
 
                     Case 3
                         state1(i) = CancelSt
-                        If trace_pp1 = 1 Then msg = "Cancel " & Str(i)
+                        If trace_pp = 1 Then msg = "Cancel " & Str(i)
 
                     Case 4
                         state1(i) = CancelSt
-                        If trace_pp1 = 1 Then msg = "Cancel " & Str(i)
+                        If trace_pp = 1 Then msg = "Cancel " & Str(i)
 
                 End Select
                 If msg <> "" Then
@@ -269,9 +264,8 @@ End Sub
     Public Sub Methode_1_PP1()
 
         ' Worker 1's stars are istart, istart + np, istart + 2*np, and so on. With istart = 1, np
-        ' = 4 and totstar = 10, worker 1 takes 1, 5 and 9 and worker 4 takes 4 and 8. The 1.0F
-        ' term makes the sum a Single that converts back to the Integer istart.
-        Dim lim1 As Integer = istart + 1.0F - 1
+        ' = 4 and totstar = 10, worker 1 takes 1, 5 and 9 and worker 4 takes 4 and 8.
+        Dim lim1 As Integer = istart
         amax = 0
         Dim i As Integer
         Dim n As Integer = 0
@@ -330,7 +324,7 @@ End Sub
     Public Sub Methode_1_PP2()
 
         ' Same as Methode_1_PP1 for worker 2: first star istart + 1, then every np-th.
-        Dim lim1 As Integer = istart + 2.0F - 1
+        Dim lim1 As Integer = istart + 1
         amax = 0
         Dim i As Integer
         Dim n As Integer = 0
@@ -378,7 +372,7 @@ End Sub
     Public Sub Methode_1_PP3()
 
         ' Same as Methode_1_PP1 for worker 3: first star istart + 2, then every np-th.
-        Dim lim1 As Integer = istart + 3.0F - 1
+        Dim lim1 As Integer = istart + 2
         amax = 0
         Dim i As Integer
         Dim n As Integer = 0
@@ -426,7 +420,7 @@ End Sub
     Public Sub Methode_1_PP4()
 
         ' Same as Methode_1_PP1 for worker 4: first star istart + 3, then every np-th.
-        Dim lim1 As Integer = istart + 4.0F - 1
+        Dim lim1 As Integer = istart + 3
         amax = 0
         Dim i As Integer
         Dim n As Integer = 0
@@ -475,7 +469,7 @@ End Sub
         ' increments (h times acceleration) and kbx/kby hold position increments (h times
         ' velocity). Each worker writes these only for its own stars but reads them for all stars.
         Inkey = ""
-        Dim lim1 As Integer = istart + 1.0F - 1
+        Dim lim1 As Integer = istart
         amax = 0
         Dim sum = 0
         Dim i, l As Integer
@@ -494,7 +488,7 @@ End Sub
         nnout(1) = nnout(1) + sum
         ' Barrier 1: all workers are lined up before any of them reads the positions of stars
         ' owned by the others.
-        Synchronisation(1.0F, 1)
+        Synchronisation(1, 1)
 
 
         ' l runs over every star and k over this worker's stars. Here dx points from star k toward
@@ -527,7 +521,7 @@ End Sub
         Next
         ' Stage 2 reads kbx0 of every star, written by its owner just above, so no worker may
         ' continue until all have written it.
-        Synchronisation(1.0F, 2)
+        Synchronisation(1, 2)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -558,7 +552,7 @@ End Sub
             kby1(i) = h * (vy0(i) + kay0(i) / 2)
         Next
         ' Barrier 3: stage 3 reads kbx1 of every star.
-        Synchronisation(1.0F, 3)
+        Synchronisation(1, 3)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -586,7 +580,7 @@ End Sub
             kby2(i) = h * (vy0(i) + kay1(i) / 2)
         Next
         ' Barrier 4: stage 4 reads kbx2 of every star.
-        Synchronisation(1.0F, 4)
+        Synchronisation(1, 4)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -615,7 +609,7 @@ End Sub
             kby3(i) = h * (vy0(i) + kay2(i))
         Next
         ' Barrier 5: all stage-4 reads of x0 are finished before any x0 is overwritten below.
-        Synchronisation(1.0F, 5)
+        Synchronisation(1, 5)
         For i = lim1 To totstar Step np
             ' Weights 1, 2, 2, 1 over 6: if all four increments are 0.3, the velocity changes by
             ' 0.3.
@@ -630,7 +624,7 @@ End Sub
         Next
         ' Barrier 6: every worker has its new state in x1, y1, vx1 and vy1 before the old state is
         ' replaced.
-        Synchronisation(1.0F, 6)
+        Synchronisation(1, 6)
         For i = lim1 To totstar Step np
 
             x0(i) = x1(i)
@@ -644,7 +638,7 @@ End Sub
         ' The same step with a barrier after every loop, using stage numbers 1 to 10. A barrier
         ' opens only when np slots hold the same stage number, so all workers in one step must use
         ' the same barrier sequence.
-        Dim lim1 As Integer = istart + 1.0F - 1
+        Dim lim1 As Integer = istart
         amax = 0
         Dim sum = 0
         Dim i, l As Integer
@@ -659,7 +653,7 @@ End Sub
             kbx2(i) = 0 : kby2(i) = 0 : kbx3(i) = 0 : kby3(i) = 0
             sum = sum + 1
         Next
-        Synchronisation(1.0F, 1)
+        Synchronisation(1, 1)
 
 
         For l = istart To totstar
@@ -683,12 +677,12 @@ End Sub
                 End If
             Next
         Next
-        Synchronisation(1.0F, 2)
+        Synchronisation(1, 2)
         For i = lim1 To totstar Step np
             kbx0(i) = h * vx0(i)
             kby0(i) = h * vy0(i)
         Next
-        Synchronisation(1.0F, 3)
+        Synchronisation(1, 3)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -711,12 +705,12 @@ End Sub
                 End If
             Next
         Next
-        Synchronisation(1.0F, 4)
+        Synchronisation(1, 4)
         For i = lim1 To totstar Step np
             kbx1(i) = h * (vx0(i) + kax0(i) / 2)
             kby1(i) = h * (vy0(i) + kay0(i) / 2)
         Next
-        Synchronisation(1.0F, 5)
+        Synchronisation(1, 5)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -738,12 +732,12 @@ End Sub
                 End If
             Next
         Next
-        Synchronisation(1.0F, 6)
+        Synchronisation(1, 6)
         For i = lim1 To totstar Step np
             kbx2(i) = h * (vx0(i) + kax1(i) / 2)
             kby2(i) = h * (vy0(i) + kay1(i) / 2)
         Next
-        Synchronisation(1.0F, 7)
+        Synchronisation(1, 7)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -766,12 +760,12 @@ End Sub
                 End If
             Next
         Next
-        Synchronisation(1.0F, 8)
+        Synchronisation(1, 8)
         For i = lim1 To totstar Step np
             kbx3(i) = h * (vx0(i) + kax2(i))
             kby3(i) = h * (vy0(i) + kay2(i))
         Next
-        Synchronisation(1.0F, 9)
+        Synchronisation(1, 9)
         For i = lim1 To totstar Step np
             vx1(i) = vx0(i) + (kax0(i) + 2 * kax1(i) + 2 * kax2(i) + kax3(i)) / 6
             vy1(i) = vy0(i) + (kay0(i) + 2 * kay1(i) + 2 * kay2(i) + kay3(i)) / 6
@@ -782,7 +776,7 @@ End Sub
             x1(i) = x0(i) + (kbx0(i) + 2 * kbx1(i) + 2 * kbx2(i) + kbx3(i)) / 6
             y1(i) = y0(i) + (kby0(i) + 2 * kby1(i) + 2 * kby2(i) + kby3(i)) / 6
         Next
-        Synchronisation(1.0F, 10)
+        Synchronisation(1, 10)
         For i = lim1 To totstar Step np
 
             x0(i) = x1(i)
@@ -796,7 +790,7 @@ End Sub
     Public Sub Methode_2_PP2()
         ' Runge-Kutta step for worker 2: slot 2 and stars istart + 1, then every np-th. Barriers 1
         ' to 6 match Methode_2_PP1.
-        Dim lim1 As Integer = istart + 2.0F - 1
+        Dim lim1 As Integer = istart + 1
         amax = 0
         Dim sum = 0
         Dim i, l As Integer
@@ -812,7 +806,7 @@ End Sub
             kbx2(i) = 0 : kby2(i) = 0 : kbx3(i) = 0 : kby3(i) = 0
             sum = sum + 1
         Next i
-        Synchronisation(2.0F, 1)
+        Synchronisation(2, 1)
 
 
         For l = istart To totstar
@@ -840,7 +834,7 @@ End Sub
             kbx0(i) = h * vx0(i)
             kby0(i) = h * vy0(i)
         Next
-        Synchronisation(2.0F, 2)
+        Synchronisation(2, 2)
 
         For l = istart To totstar
             For k = lim1 To totstar Step np
@@ -868,7 +862,7 @@ End Sub
             kbx1(i) = h * (vx0(i) + kax0(i) / 2)
             kby1(i) = h * (vy0(i) + kay0(i) / 2)
         Next
-        Synchronisation(2.0F, 3)
+        Synchronisation(2, 3)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -894,7 +888,7 @@ End Sub
             kbx2(i) = h * (vx0(i) + kax1(i) / 2)
             kby2(i) = h * (vy0(i) + kay1(i) / 2)
         Next
-        Synchronisation(2.0F, 4)
+        Synchronisation(2, 4)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -921,7 +915,7 @@ End Sub
             kbx3(i) = h * (vx0(i) + kax2(i))
             kby3(i) = h * (vy0(i) + kay2(i))
         Next
-        Synchronisation(2.0F, 5)
+        Synchronisation(2, 5)
         For i = lim1 To totstar Step np
             vx1(i) = vx0(i) + (kax0(i) + 2 * kax1(i) + 2 * kax2(i) + kax3(i)) / 6
             vy1(i) = vy0(i) + (kay0(i) + 2 * kay1(i) + 2 * kay2(i) + kay3(i)) / 6
@@ -932,7 +926,7 @@ End Sub
             x1(i) = x0(i) + (kbx0(i) + 2 * kbx1(i) + 2 * kbx2(i) + kbx3(i)) / 6
             y1(i) = y0(i) + (kby0(i) + 2 * kby1(i) + 2 * kby2(i) + kby3(i)) / 6
         Next
-        Synchronisation(2.0F, 6)
+        Synchronisation(2, 6)
         For i = lim1 To totstar Step np
 
             x0(i) = x1(i)
@@ -946,7 +940,7 @@ End Sub
     Public Sub Methode_2_PP3()
         ' Runge-Kutta step for worker 3: slot 3 and stars istart + 2, then every np-th. Barriers 1
         ' to 6 match Methode_2_PP1.
-        Dim lim1 As Integer = istart + 3.0F - 1
+        Dim lim1 As Integer = istart + 2
         amax = 0
         Dim sum = 0
         Dim i, l As Integer
@@ -961,7 +955,7 @@ End Sub
             kbx2(i) = 0 : kby2(i) = 0 : kbx3(i) = 0 : kby3(i) = 0
             sum = sum + 1
         Next i
-        Synchronisation(3.0F, 1)
+        Synchronisation(3, 1)
 
 
         For l = istart To totstar
@@ -989,7 +983,7 @@ End Sub
             kbx0(i) = h * vx0(i)
             kby0(i) = h * vy0(i)
         Next
-        Synchronisation(3.0F, 2)
+        Synchronisation(3, 2)
 
         For l = istart To totstar
             For k = lim1 To totstar Step np
@@ -1017,7 +1011,7 @@ End Sub
             kbx1(i) = h * (vx0(i) + kax0(i) / 2)
             kby1(i) = h * (vy0(i) + kay0(i) / 2)
         Next
-        Synchronisation(3.0F, 3)
+        Synchronisation(3, 3)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -1043,7 +1037,7 @@ End Sub
             kbx2(i) = h * (vx0(i) + kax1(i) / 2)
             kby2(i) = h * (vy0(i) + kay1(i) / 2)
         Next
-        Synchronisation(3.0F, 4)
+        Synchronisation(3, 4)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -1070,7 +1064,7 @@ End Sub
             kbx3(i) = h * (vx0(i) + kax2(i))
             kby3(i) = h * (vy0(i) + kay2(i))
         Next
-        Synchronisation(3.0F, 5)
+        Synchronisation(3, 5)
         For i = lim1 To totstar Step np
             vx1(i) = vx0(i) + (kax0(i) + 2 * kax1(i) + 2 * kax2(i) + kax3(i)) / 6
             vy1(i) = vy0(i) + (kay0(i) + 2 * kay1(i) + 2 * kay2(i) + kay3(i)) / 6
@@ -1081,7 +1075,7 @@ End Sub
             x1(i) = x0(i) + (kbx0(i) + 2 * kbx1(i) + 2 * kbx2(i) + kbx3(i)) / 6
             y1(i) = y0(i) + (kby0(i) + 2 * kby1(i) + 2 * kby2(i) + kby3(i)) / 6
         Next
-        Synchronisation(3.0F, 6)
+        Synchronisation(3, 6)
         For i = lim1 To totstar Step np
 
             x0(i) = x1(i)
@@ -1097,7 +1091,7 @@ End Sub
     ''' 6 match Methode_2_PP1.
     ''' </summary>
     Public Sub Methode_2_PP4()
-        Dim lim1 As Integer = istart + 4.0F - 1
+        Dim lim1 As Integer = istart + 3
         amax = 0
         Dim sum = 0
         Dim i, l As Integer
@@ -1112,7 +1106,7 @@ End Sub
             kbx2(i) = 0 : kby2(i) = 0 : kbx3(i) = 0 : kby3(i) = 0
             sum = sum + 1
         Next
-        Synchronisation(4.0F, 1)
+        Synchronisation(4, 1)
 
 
         For l = istart To totstar
@@ -1140,7 +1134,7 @@ End Sub
             kbx0(i) = h * vx0(i)
             kby0(i) = h * vy0(i)
         Next
-        Synchronisation(4.0F, 2)
+        Synchronisation(4, 2)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -1167,7 +1161,7 @@ End Sub
             kbx1(i) = h * (vx0(i) + kax0(i) / 2)
             kby1(i) = h * (vy0(i) + kay0(i) / 2)
         Next
-        Synchronisation(4.0F, 3)
+        Synchronisation(4, 3)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -1193,7 +1187,7 @@ End Sub
             kbx2(i) = h * (vx0(i) + kax1(i) / 2)
             kby2(i) = h * (vy0(i) + kay1(i) / 2)
         Next
-        Synchronisation(4.0F, 4)
+        Synchronisation(4, 4)
         For l = istart To totstar
             For k = lim1 To totstar Step np
                 If l <> k Then
@@ -1220,7 +1214,7 @@ End Sub
             kbx3(i) = h * (vx0(i) + kax2(i))
             kby3(i) = h * (vy0(i) + kay2(i))
         Next
-        Synchronisation(4.0F, 5)
+        Synchronisation(4, 5)
         For i = lim1 To totstar Step np
             vx1(i) = vx0(i) + (kax0(i) + 2 * kax1(i) + 2 * kax2(i) + kax3(i)) / 6
             vy1(i) = vy0(i) + (kay0(i) + 2 * kay1(i) + 2 * kay2(i) + kay3(i)) / 6
@@ -1231,7 +1225,7 @@ End Sub
             x1(i) = x0(i) + (kbx0(i) + 2 * kbx1(i) + 2 * kbx2(i) + kbx3(i)) / 6
             y1(i) = y0(i) + (kby0(i) + 2 * kby1(i) + 2 * kby2(i) + kby3(i)) / 6
         Next
-        Synchronisation(4.0F, 6)
+        Synchronisation(4, 6)
         For i = lim1 To totstar Step np
 
             x0(i) = x1(i)
@@ -1246,12 +1240,8 @@ End Sub
         ' Barrier: worker pnbr records stage stat and spins until the four slots sum to np * stat.
         ' With np = 3 and stat = 4, it waits for a sum of 12, which is three slots at 4 and the
         ' unused slot at 0.
-        Dim j, n, trace_pp1 As Integer
+        Dim j, n As Integer
         Dim msg As String
-        trace_pp1 = 0
-
-
-        If trace_pp = 1 Then trace_pp1 = 1
 
         ' Even and odd stages use separate arrays. A worker leaving this barrier writes its next
         ' stage to the other array, so this sum stays fixed until every worker has left.
@@ -1262,7 +1252,7 @@ End Sub
                 j = sync0(1) + sync0(2) + sync0(3) + sync0(4)
                 If pnbr = 1 Then System.Windows.Forms.Application.DoEvents()
             Loop While j <> np * stat
-            If trace_pp1 = 1 Or n > 0 Then
+            If trace_pp = 1 Or n > 0 Then
                 msg = "Synchronisation" & Str(pnbr) & Str(sync0(1)) & Str(sync0(2)) & Str(sync0(3)) & Str(sync0(4)) & " np " & Str(np) & " match" & Str(n) & Str(nnout(pnbr))
                 ' Only worker 1 writes trace messages.
                 If pnbr = 1 Then DISPLAY1(indd1, msg)
@@ -1274,7 +1264,7 @@ End Sub
                 j = sync1(1) + sync1(2) + sync1(3) + sync1(4)
                 If pnbr = 1 Then System.Windows.Forms.Application.DoEvents()
             Loop While j <> np * stat
-            If trace_pp1 = 1 Or n > 0 Then
+            If trace_pp = 1 Or n > 0 Then
                 msg = "Synchronisation" & Str(pnbr) & Str(sync1(1)) & Str(sync1(2)) & Str(sync1(3)) & Str(sync1(4)) & " np " & Str(np) & " match" & Str(n) & Str(nnout(pnbr))
                 If pnbr = 1 Then DISPLAY1(indd1, msg)
             End If
