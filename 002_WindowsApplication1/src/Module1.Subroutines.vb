@@ -241,19 +241,17 @@ Partial Module Module1
         '        mask1$ = "###,###,###,###.###"
         '        mask1$ = "##0,000,000,000.00"
         '        mask1$ = "----############.##############"
-        Dim total_digits, print_comma, int_digits, dec_digits, len1, len2, i, total_len1 As Object
-        Dim letter, out1, out2, bigpart, liltpart As String
+        Dim total_digits, int_digits, dec_digits, len1, len2, i As Object
+        Dim letter, out1, out2, zeros, liltpart As String
         Dim bignumber As Double
         Dim inx1, power_ten As Object
-
-        print_comma = 0
 
         out1 = ""
         letter = ""
         temp = ""
         inx1 = inx
         out2 = "                    "
-        bigpart = "000000000"
+        zeros = "000000000"
 
 
         'PROCESS DECIMAL SYMBOLS. COMMA OR POINT  
@@ -271,9 +269,6 @@ Partial Module Module1
             End If
         Next i
 
-        If print_comma = 1 Then
-        End If
-
 
         bignumber = 10 ^ int_digits
 
@@ -287,10 +282,6 @@ Partial Module Module1
                 dec_digits = total_digits - int_digits - 1
                 If dec_digits < 0 Then
                     dec_digits = 0
-                    If print_comma = 1 Then
-
-                    End If
-
                 End If
 
             End If
@@ -313,8 +304,6 @@ Partial Module Module1
             out1 += temp
 
 
-            If print_comma = 1 Then
-            End If
             len1 = Len(out1)
         Else
 
@@ -323,17 +312,12 @@ Partial Module Module1
             out1 = LTrim(Str(Fix(inx)))
             If inx < 0 And inx > -1 Then out1 = "-0"
             len1 = Len(out1)
-            If print_comma = 1 Then
-            End If
         End If
 
         If len1 < int_digits Then
             ' Short integer parts are padded with leading spaces to int_digits.
             out1 = Mid(out2, 1, int_digits - len1) & out1
             len1 = Len(out1)
-            If print_comma = 1 Then
-            End If
-
         End If
 
 
@@ -356,10 +340,7 @@ Partial Module Module1
 
             If len2 < dec_digits Then
 
-                If print_comma = 1 Then
-                End If
-
-                liltpart = Mid(bigpart, 1, dec_digits - len2) & liltpart
+                liltpart = Mid(zeros, 1, dec_digits - len2) & liltpart
             End If
 
             ' The output always uses ".", even when the mask uses ",".
@@ -371,10 +352,6 @@ Partial Module Module1
 
         End If
 
-        total_len1 = Len(out2)
-
-        If total_len1 > total_digits And print_comma = 1 Then
-        End If
         ' The result is appended to out, so callers must clear it first.
         out += out2
     End Sub
