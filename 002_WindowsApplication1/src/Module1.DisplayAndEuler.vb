@@ -68,7 +68,7 @@ Partial Module Module1
         rr1 = rr1 & "    angle " & rrs
         seco = 0
         Call Form3Mesg(seco, rr1) 'txt on position
-        If m2 = 1 Then GoTo skipi4
+        If m2 = 1 Then GoTo Done
         j5 = nstar
         ' Limits the stars shown per ring so that every ring fits in the nmesg rows. Example: 30 /
         ' 4 rings gives 7.
@@ -98,7 +98,7 @@ Partial Module Module1
             Call USINGX(vr, "#####.000000000000", rr3)
             Call Form3Mesg(seco, rr3) 'txt on position
             seco = seco + 1
-            If seco = nmesg Then GoTo skipi4
+            If seco = nmesg Then GoTo Done
         End If
         For ii5 = 1 To totstar Step j5
             For i = 0 To k - 1
@@ -115,29 +115,29 @@ Partial Module Module1
                 Call USINGX(vr, "#####.000000000000", rr3)
                 Call Form3Mesg(seco, rr3) 'txt on position
                 seco = seco + 1
-                If seco = nmesg Then GoTo skipi4
+                If seco = nmesg Then GoTo Done
             Next i
         Next ii5
-skipi4:
+Done:
     End Sub
 
     Public Sub METHODE1(ByVal mybitmap As Object)
         Dim ax, ay, r, r2 As Object
         Dim j, ii As Integer
-        Dim autoval As Object
+        Dim tstart As Object
         Dim ss1 As String
-        Dim i9 As Integer
-        Dim t1 As Object
-        Dim ix, iy, a1, b1 As Object
+        Dim counter As Integer
+        Dim timelast As Object
+        Dim dx, dy, a, t As Object
         sdt = 0
-        autoval = Timer
-        Dim laat, t2 As Object
-        t1 = 0
-        i9 = 0
-        Form2.Tcycle.Text = i9
+        tstart = Timer
+        Dim ttnow, elapsed As Object
+        timelast = 0
+        counter = 0
+        Form2.Tcycle.Text = counter
         Do
-            i9 = i9 + 1
-            Form2.Tcycle.Text = i9
+            counter = counter + 1
+            Form2.Tcycle.Text = counter
             sdt = sdt + dt
             j = istart
             amax = 0
@@ -148,28 +148,28 @@ skipi4:
                 ii = istart
                 Do
                     If j <> ii Then
-                        ix = x0(j) - x0(ii)
-                        iy = y0(j) - y0(ii)
+                        dx = x0(j) - x0(ii)
+                        dy = y0(j) - y0(ii)
                         ' Positions come only from x0/y0, so every star in this sweep feels the
                         ' others at the same time level. x1/y1 are not read until the copy below.
-                        r2 = ix * ix + iy * iy
+                        r2 = dx * dx + dy * dy
                         r = Math.Sqrt(r2)
-                        a1 = G * m(ii) / r2
+                        a = G * m(ii) / r2
                         ' amax records the Newtonian value, before any MOND replacement.
-                        If a1 > amax Then amax = a1
+                        If a > amax Then amax = a
                         If mond = 1 Then
-                            ' MOND swaps a for sqrt(a*a0) and keeps the sign. Example: a1 = 1E-12,
+                            ' MOND swaps a for sqrt(a*a0) and keeps the sign. Example: a = 1E-12,
                             ' monda0 = 1E-10 gives 1E-11.
-                            b1 = a1 * monda0
-                            If b1 > 0 Then a1 = Math.Sqrt(b1) Else a1 = -Math.Sqrt(-b1)
+                            t = a * monda0
+                            If t > 0 Then a = Math.Sqrt(t) Else a = -Math.Sqrt(-t)
                         End If
-                        ax = ax + a1 * ix / r
-                        ay = ay + a1 * iy / r
+                        ax = ax + a * dx / r
+                        ay = ay + a * dy / r
                     End If
                     ii = ii + 1
                 Loop While ii <= totstar
                 ' Velocity is updated first and the new velocity moves the position (semi-implicit
-                ' Euler). The minus sign is needed because ix, iy point from the source ii toward
+                ' Euler). The minus sign is needed because dx, dy point from the source ii toward
                 ' star j.
                 vx1(j) = vx0(j) - ax * dt
                 vy1(j) = vy0(j) - ay * dt
@@ -177,12 +177,12 @@ skipi4:
                 y1(j) = y0(j) + vy1(j) * dt
                 j = j + 1
             Loop While j <= totstar
-            laat = Timer
-            t2 = laat - autoval
+            ttnow = Timer
+            elapsed = ttnow - tstart
             ' Drawing runs at most every 0.5 s of Timer, so the step rate does not depend on how
             ' slow drawing is. DISPLAY0 still reads x0, which holds the previous step here.
-            If laat > t1 + 0.5 Then
-                t1 = laat
+            If ttnow > timelast + 0.5 Then
+                timelast = ttnow
                 Call DISPLAY0(mybitmap)
                 If trace_pp = 0 Then
                     Call DISPLAY2()
@@ -192,8 +192,8 @@ skipi4:
                 ss1 = Str(Int(sdt * 360 * 100 / trev) / 100)
                 Form2.TAngle.Text = ss1
             End If
-            ' Int(t2*10)/10 keeps one decimal. Example: 3.47 s shows 3.4.
-            Form2.Ttime.Text = Str(Int(t2 * 10) / 10)
+            ' Int(elapsed*10)/10 keeps one decimal. Example: 3.47 s shows 3.4.
+            Form2.Ttime.Text = Str(Int(elapsed * 10) / 10)
             ' The old state is overwritten only after all stars have their new values, because any
             ' earlier copy would mix the two time levels.
             For j = istart To totstar
@@ -204,8 +204,8 @@ skipi4:
             Next j
             System.Windows.Forms.Application.DoEvents()
             If Inkey = "End" Then End ' stop
-            ' i9 keeps counting after a pause, so target only stops the run once.
-            If Inkey = "Stop" Or i9 = target Then
+            ' counter keeps counting after a pause, so target only stops the run once.
+            If Inkey = "Stop" Or counter = target Then
                 Inkey = ""
                 Form1.Command_End.Text = "End"
                 Form1.Command_Start.Visible = True
@@ -220,7 +220,7 @@ skipi4:
                            Form1.Command_Start.Text = "Start"
                         Form1.Command_Continue.Visible = False
                         Form1.LMesg1.Text = ""
-                        GoTo l1
+                        GoTo LeaveRun
                     End If
                 Loop Until Inkey <> ""
                 Form1.LMesg1.Text = ""
@@ -231,33 +231,33 @@ skipi4:
                 If Inkey = "No" Then Exit Do
             End If
         Loop
-l1:
+LeaveRun:
     End Sub
 
     Public Sub METHODE1_PP(ByVal mybitmap As Object)
         Dim j As Integer
-        Dim autoval As Object
+        Dim tstart As Object
         Dim ss1 As String
-        Dim i9 As Integer
-        Dim t1 As Object
+        Dim counter As Integer
+        Dim timelast As Object
         sdt = 0
-        autoval = Timer
-        Dim laat, t2 As Object
-        t1 = 0
-        i9 = 0
-        Form2.Tcycle.Text = i9
+        tstart = Timer
+        Dim ttnow, elapsed As Object
+        timelast = 0
+        counter = 0
+        Form2.Tcycle.Text = counter
         Do
-            i9 = i9 + 1
-            Form2.Tcycle.Text = i9
+            counter = counter + 1
+            Form2.Tcycle.Text = counter
             sdt = sdt + dt
             j = istart
             amax = 0
             Locate(1, 1)
             Call PROC1()
-            laat = Timer
-            t2 = laat - autoval
-            If laat > t1 + 0.5 Then
-                t1 = laat
+            ttnow = Timer
+            elapsed = ttnow - tstart
+            If ttnow > timelast + 0.5 Then
+                timelast = ttnow
                 Call DISPLAY0(mybitmap)
                 If trace_pp = 0 Then
                     Call DISPLAY2()
@@ -272,10 +272,10 @@ l1:
                 vx0(j) = vx1(j)
                 vy0(j) = vy1(j)
             Next j
-            Form2.Ttime.Text = Str(Int(t2 * 10) / 10)
+            Form2.Ttime.Text = Str(Int(elapsed * 10) / 10)
             System.Windows.Forms.Application.DoEvents()
             If Inkey = "End" Then End ' stop
-            If Inkey = "Stop" Or i9 = target Then
+            If Inkey = "Stop" Or counter = target Then
                 Inkey = ""
                 Form1.Command_End.Text = "End"
                 Form1.Command_Start.Visible = True
@@ -288,7 +288,7 @@ l1:
                            Form1.Command_Start.Text = "Start"
                         Form1.Command_Continue.Visible = False
                         Form1.LMesg1.Text = ""
-                        GoTo l1
+                        GoTo LeaveRun
                     End If
                 Loop Until Inkey <> ""
                 Form1.LMesg1.Text = ""
@@ -299,7 +299,7 @@ l1:
                 If Inkey = "No" Then Exit Do
             End If
         Loop
-l1:
+LeaveRun:
         Call Cancel(0)
         Form4.Tnp.Text = np
     End Sub

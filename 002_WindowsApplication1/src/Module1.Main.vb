@@ -617,7 +617,7 @@ Start1:
             err1 = 100000000.0
             err12 = err1
 
-Start45:
+NextPass:
 
             err11 = err12
             err12 = err1
@@ -741,7 +741,7 @@ Start45:
 
             If loopmode = -1 Then
                 indx = loopmode
-                GoTo 567
+                GoTo MondDone
             End If
 
             indx = indx + 1
@@ -757,11 +757,11 @@ Start45:
             ' decimals, after 1000 passes, when the error rises twice in a row, on Stop, or when
             ' loopmode is -1.
             If Int(err1 * 1000) = Int(err12 * 1000) Then
-                GoTo 567
+                GoTo MondDone
             End If
 
             If indx = 1000 Then
-                GoTo 567
+                GoTo MondDone
             End If
 
             If err1 > err12 And err12 > err11 Then
@@ -772,12 +772,12 @@ Start45:
                     tt3x = tt3x + Str(Int(mm(ring) / msun))
                 Next ring
 
-                GoTo 567
+                GoTo MondDone
 
             End If
 
             If Inkey = "Stop" Then
-                GoTo 567
+                GoTo MondDone
             End If
 
             For ring = 1 To nring
@@ -807,9 +807,9 @@ Start45:
 
             Next ring
 
-            GoTo Start45
+            GoTo NextPass
 
-567:
+MondDone:
 
             Form1.TLoop.Text = Str(indx)
             Form1.Terror.Text = CStr(Int(Sqrt(err1) * 1000) / 1000)

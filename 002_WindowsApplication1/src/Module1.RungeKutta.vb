@@ -28,19 +28,19 @@ Partial Module Module1
 
         Dim tstart As Object = Timer
 
-        Dim ttee As Object
+        Dim elapsed As Object
         Dim ttnow As Object
-        ' ttec starts at 0, so the first cycle always redraws.
-        Dim ttec As Object = 0
-        Dim ttel As Integer = 0
+        ' timelast starts at 0, so the first cycle always redraws.
+        Dim timelast As Object = 0
+        Dim counter As Integer = 0
 
         Dim cvalues As String
 
-        Form2.Tcycle.Text = ttel
+        Form2.Tcycle.Text = counter
         '*******************************************************************
         '*******************************************************************
         'start DO loop
-2345:
+NextCycle:
         ' sdt grows by dt once per cycle and drives the displayed rotation angle.
         sdt = sdt + dt
 
@@ -252,12 +252,12 @@ Partial Module Module1
         'repeat orbits 
 
         ttnow = Timer
-        ttee = ttnow - tstart
+        elapsed = ttnow - tstart
         '////////////////////////////////////////////////////////////////////////////
         ' ********** changed from 0003 2010
-        If ttnow > ttec + 0.5 Then
+        If ttnow > timelast + 0.5 Then
             'refresh screen less often (change from 0003.2010)
-            ttec = ttnow
+            timelast = ttnow
             Call DISPLAY0(mybitmap)  '0003 april 2010
             If trace_pp = 0 Then Call DISPLAY2()
             Form2.PictureBox1.Image = mybitmap  '(change from 0003.2010) '0003 april 2010
@@ -268,16 +268,16 @@ Partial Module Module1
             Form2.TAngle.Text = cvalues
         End If
         ' ********** changed from 0003 2010
-        ttel = ttel + 1 'cycles
-        Form2.Tcycle.Text = ttel
+        counter = counter + 1 'cycles
+        Form2.Tcycle.Text = counter
         ' The running time is truncated to tenths: a time of 12.37 shows 12.3.
-        Form2.Ttime.Text = Str((Int(ttee * 10)) / 10) ' running time
+        Form2.Ttime.Text = Str((Int(elapsed * 10)) / 10) ' running time
         '////////////////////////////////////////////////////////////////////////////
         System.Windows.Forms.Application.DoEvents()     ' allow the user to input "end" (STOP)
         ' End terminates the whole application at once.
         If Inkey = "End" Then End
-        ' ttel keeps counting after a continue, so the target pause fires only once.
-        If Inkey = "Stop" Or ttel = target Then
+        ' counter keeps counting after a continue, so the target pause fires only once.
+        If Inkey = "Stop" Or counter = target Then
             '////////////////////////////////////////////////////////////////////
             Inkey = ""
             Form1.Command_End.Text = "End"
@@ -305,9 +305,9 @@ Partial Module Module1
             ElseIf Inkey = "No" Then
                 Exit Sub
             ElseIf Inkey = "Yes" Then
-                ' Yes resumes without resetting sdt, ttel or tstart, so the totals include the
+                ' Yes resumes without resetting sdt, counter or tstart, so the totals include the
                 ' time spent paused.
-                GoTo 2345
+                GoTo NextCycle
             Else
                 Exit Sub
             End If
@@ -315,7 +315,7 @@ Partial Module Module1
         End If
         '///////////////////////////////////////////////////////////////////////////
 
-        GoTo 2345
+        GoTo NextCycle
     End Sub
 
 End Module

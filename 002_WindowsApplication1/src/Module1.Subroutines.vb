@@ -9,27 +9,27 @@ Partial Module Module1
     Sub METHODE2_PP(ByVal mybitmap)
 
         sdt = 0
-        Dim t1 As Object = DateAndTime.Timer
+        Dim tstart As Object = DateAndTime.Timer
         Dim counter As Integer
-        Dim t31 As Object
+        Dim elapsed As Object
         counter = 0
         Form2.Tcycle.Text = counter
         Dim timetext2 As String
-        Dim halley As Object = 0
+        Dim timelast As Object = 0
         While True
             sdt += dt
-            Dim t32 As Object
+            Dim ttnow As Object
             amax = 0
 
             Call Locate(1, 1)
 
             PROC2()
-            t32 = DateAndTime.Timer
-            t31 = t32 - t1
+            ttnow = DateAndTime.Timer
+            elapsed = ttnow - tstart
             ' Drawing and the angle display are refreshed at most once every 0.5 seconds; the
             ' cycle count and time update on every step.
-            If t32 > halley + 0.5 Then
-                halley = t32
+            If ttnow > timelast + 0.5 Then
+                timelast = ttnow
                 DISPLAY0(mybitmap)
                 If trace_pp = 0 Then
                     DISPLAY2()
@@ -44,7 +44,7 @@ Partial Module Module1
             counter = counter + 1
             Form2.Tcycle.Text = counter
             ' The time keeps one decimal: 3.47 shows as 3.4.
-            Form2.Ttime.Text = Str(Int(t31 * 10) / 10)
+            Form2.Ttime.Text = Str(Int(elapsed * 10) / 10)
 
             ' Inkey and initc only change during DoEvents, so this call is what lets the buttons
             ' reach the loop.
