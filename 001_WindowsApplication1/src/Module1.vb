@@ -968,7 +968,7 @@ TOET1:
     ''' a few stars per ring, stopping at row nmesg.
     ''' </summary>
     Sub DISPLAY2()
-        Dim wat, wat1, eersterij As String
+        Dim wat, wat1, rowtext As String
         Dim tel, ili, aind, outm6, stap1 As Object
         Dim radius1, r2, vv1, v2 As Double
         Dim iring, istar As Object
@@ -1004,7 +1004,7 @@ TOET1:
             radius1 = Sqrt(r2)
             v2 = vx1(ili) * vx1(ili) + vy1(ili) * vy1(ili)
             vv1 = Sqrt(v2)
-            eersterij = ""
+            rowtext = ""
             If tel1 = 1 Then
                 wat = ""
                 USINGX(ili, "####", wat)
@@ -1013,10 +1013,10 @@ TOET1:
                 wat = wat + " v "
                 USINGX(vv1, "####.##", wat)
             End If
-            USINGX(ili, "####", eersterij)
-            USINGX(radius1 / lightyear1, "#######.0000000000", eersterij)
-            USINGX(vv1, "#####.000000000000", eersterij)
-            Call Form3Mesg(tel, eersterij)
+            USINGX(ili, "####", rowtext)
+            USINGX(radius1 / lightyear1, "#######.0000000000", rowtext)
+            USINGX(vv1, "#####.000000000000", rowtext)
+            Call Form3Mesg(tel, rowtext)
             tel = tel + 1
             If tel = nmesg Then Exit Sub
         End If
@@ -1030,11 +1030,11 @@ TOET1:
                 v2 = vx1(ili) * vx1(ili) + vy1(ili) * vy1(ili)
                 vv1 = Sqrt(v2)
                 If tel1 = 1 Then Locate(Int(stap1), 1)
-                eersterij = ""
-                USINGX(ili, "####", eersterij)
-                USINGX(radius1 / lightyear1, "#######.0000000000", eersterij)
-                USINGX(vv1, "#####.000000000000", eersterij)
-                Call Form3Mesg(tel, eersterij)
+                rowtext = ""
+                USINGX(ili, "####", rowtext)
+                USINGX(radius1 / lightyear1, "#######.0000000000", rowtext)
+                USINGX(vv1, "#####.000000000000", rowtext)
+                Call Form3Mesg(tel, rowtext)
                 tel = tel + 1
                 If tel = nmesg Then Exit Sub
             Next istar

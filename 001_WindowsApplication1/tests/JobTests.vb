@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test for each job of 001 in JOBS.md, through Module1.Main and the real forms. Form1_Load
+''' One test for each job of 001, through Module1.Main and the real forms. Form1_Load
 ''' fills in its defaults when Main shows the Control Form; a test that needs other settings shows
 ''' it first and types them, and three rings of four stars keep the runs short.
 ''' </summary>

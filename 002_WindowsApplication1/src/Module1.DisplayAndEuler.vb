@@ -55,7 +55,7 @@ Partial Module Module1
         Dim j, seco As Object
         Dim r2, r, vr, vr2 As Double
         Dim i As Object
-        Dim rr3 As String
+        Dim rowtext As String
         Dim j5 As Object, k As Object, fpi As Object
         Dim ii5 As Object
         Dim rr1, rrs As String
@@ -83,7 +83,7 @@ Partial Module Module1
             r = Math.Sqrt(r2)
             vr2 = vx1(j) * vx1(j) + vy1(j) * vy1(j)
             vr = Math.Sqrt(vr2)
-            rr3 = ""
+            rowtext = ""
             If m2 = 1 Then
                 rr1 = ""
                 Call USINGX(j, "####", rr1)
@@ -92,11 +92,11 @@ Partial Module Module1
                 rr1 = rr1 & " v "
                 Call USINGX(vr, "####.##", rr1)
             End If
-            Call USINGX(j, "####", rr3)
+            Call USINGX(j, "####", rowtext)
             ' r is measured from the origin, not from star 0, and is shown in units of lightyear1.
-            Call USINGX(r / lightyear1, "#######.0000000000", rr3)
-            Call USINGX(vr, "#####.000000000000", rr3)
-            Call Form3Mesg(seco, rr3) 'txt on position
+            Call USINGX(r / lightyear1, "#######.0000000000", rowtext)
+            Call USINGX(vr, "#####.000000000000", rowtext)
+            Call Form3Mesg(seco, rowtext) 'txt on position
             seco = seco + 1
             If seco = nmesg Then GoTo Done
         End If
@@ -109,11 +109,11 @@ Partial Module Module1
                 vr2 = vx1(j) * vx1(j) + vy1(j) * vy1(j)
                 vr = Math.Sqrt(vr2)
                 If m2 = 1 Then Locate(Int(fpi), 1)
-                rr3 = ""
-                Call USINGX(j, "####", rr3)
-                Call USINGX(r / lightyear1, "#######.0000000000", rr3)
-                Call USINGX(vr, "#####.000000000000", rr3)
-                Call Form3Mesg(seco, rr3) 'txt on position
+                rowtext = ""
+                Call USINGX(j, "####", rowtext)
+                Call USINGX(r / lightyear1, "#######.0000000000", rowtext)
+                Call USINGX(vr, "#####.000000000000", rowtext)
+                Call Form3Mesg(seco, rowtext) 'txt on position
                 seco = seco + 1
                 If seco = nmesg Then GoTo Done
             Next i

@@ -4,11 +4,11 @@ Partial Module Module1
     Public Sub RESIZEX(ByVal scale1)
 
 
-        Dim varN = 20
-        Form2.PictureBox1.Top = 1 + varN
+        Dim topmargin = 20
+        Form2.PictureBox1.Top = 1 + topmargin
         Form2.PictureBox1.Left = 1
         Form2.PictureBox1.Width = Form2.Width - 20
-        Form2.PictureBox1.Height = Form2.Height - 40 - varN
+        Form2.PictureBox1.Height = Form2.Height - 40 - topmargin
 
 
         Dim w, h, h2, w2, nsquare
@@ -27,7 +27,7 @@ Partial Module Module1
         Form2Height = h2
         ' Adds back the margins subtracted above.
         Form2.Width = Form2.PictureBox1.Width + 20
-        Form2.Height = Form2.PictureBox1.Height + 40 + varN
+        Form2.Height = Form2.PictureBox1.Height + 40 + topmargin
 
 
     End Sub

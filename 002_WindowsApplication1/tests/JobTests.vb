@@ -1,5 +1,5 @@
 ''' <summary>
-''' One test for each job of 002 in JOBS.md, through Form1's Start button and Module1.Main as the
+''' One test for each job of 002, through Form1's Start button and Module1.Main as the
 ''' program joins them. Three rings of four stars keep the runs short.
 ''' </summary>
 Public Class JobTests
