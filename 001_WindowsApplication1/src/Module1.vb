@@ -31,12 +31,8 @@ Module Module1
     Public INKEY As String 'key to select Form1 actions
     Public initc As Integer
     Private Const zwart As Integer = 0
-    Private Const rood As Integer = 12 '&HC bright red
-    Private Const geel As Integer = 14 '&HE
     Private Const grijsc As Integer = 7
     Private Const wit As Integer = 15
-    Private Const ESC As Integer = 27
-    Private Const ENTER As Integer = 13
     Private Const TAB0 As Integer = 9
     Public Const nmesg As Integer = 30
     Private Const lightyear1 As Double = 9460000000000.0 '  light year in kilometers

@@ -2,7 +2,6 @@ Imports System.Math
 
 Partial Module Module1
     Public maxcoef As Object = 0
-    Private Const ESC As Integer = &H1B
     ''''sub's and functions 
 
 
